@@ -10,7 +10,7 @@ Partial Public Class frmSetting
         Dim strInput As String = ""
         Dim lngDataEndC As Long
         Dim strDB As String
-        Dim lngByte As Long
+        Dim lngByte As Integer
         Dim strAA As String = ""
         Dim strAB As String
         Dim strAD As String

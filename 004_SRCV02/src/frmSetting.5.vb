@@ -4,6 +4,10 @@ Imports System.Threading
 Partial Public Class frmSetting
     Inherits System.Windows.Forms.Form
 
+    ' The option word Case 5 builds and Case 11 stores, and the flag Case 11 sets on a change.
+    Private ChkTempOPT As String
+    Private TempLng3 As Long
+
     ''' <summary>
     ''' Builds and sends the frame for the current step of a settings transfer. The step is how far
     ''' the sequence digit has moved from mIntDatanosta. Steps 0 to 9 each send one changed field

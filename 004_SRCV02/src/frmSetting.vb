@@ -1,21 +1,11 @@
 Partial Public Class frmSetting
     Inherits System.Windows.Forms.Form
 
-    Dim mStrDeg, mStrNone, mStrSearchingBluetooth, mStrBluetoothConnectionSuccess, mStrBluetoothCconnectionFailure, mStrPleaseLoadToolSetting, mStrTitleE,
-        mStrChangeToolID As String
-    Dim mStrCouldNotLoadToolSet, mStrCheckCommuniStatus, mStrToolSetDataSending, mStrToolIDStored, mStrTargetTorqueStored,
-        mStrTargetTorqueToleranceStored, mStrTargetAngleStored, mStrTargetAngleTolStored, mStrOptionSettingStored, mStrToolSettingDataStored,
-        mStrCouldNotSendToolSet As String
-
-    Dim mStr11, mStrToolFactorSending, mStrToolFactorStored, mStrToolTorqueCalibFacStored, mStrToolCalibFacInitializing,
-        mStrToolCalibFacInitialized, mStr20, mStr21 As String
-
-    Dim mStrCouldNotLoadReceiverSetting, mStr26, mStrReceiverSettingSending, mStrReceiverOptionStored, mStrReceiverSettingStored,
-        mStrCouldNotSendReceiverSetting As String
-    Dim mStrTransmitterSettingLoading, mStrTransmitterSettingLoaded, mStrCouldNotLoadTransmitterSetting, mStrTransmitterSettingSending,
-        mStrTransmitterOptionStored,
-        mStrTransmitterSettingStored, mStrScrewFasteningDataReceiving, mStrTitle, mStrErrCOMPort, mStrErrNumber,
-        mStrCOMport, mStrIllegalCOMport As String
+    Dim mStrDeg As String
+    Dim mStrCouldNotLoadToolSet As String
+    Dim mStr11 As String
+    Dim mStrCouldNotLoadReceiverSetting As String
+    Dim mStrTransmitterSettingLoading As String
 
     ''' <summary>
     ''' Fills every message string for the chosen language, probes the serial ports, restores saved
