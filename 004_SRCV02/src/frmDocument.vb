@@ -60,7 +60,7 @@ Public Class frmDocument
         Dim lngEnd As Integer
         If SerialPort1.IsOpen = False Then Exit Sub
         Try
-            mStrRXD = mStrRXD & SerialPort1.ReadExisting
+            If SerialPort1.BytesToRead > 0 Then mStrRXD = mStrRXD & SerialPort1.ReadExisting
         Catch ex As Exception
             Exit Sub
         End Try

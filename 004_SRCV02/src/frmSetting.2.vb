@@ -199,7 +199,8 @@ Partial Public Class frmSetting
         Do
 3090:
             Try
-                strInput = SerialPort1.ReadExisting
+                ' Read only what has come: under Mono, ReadExisting on an empty line waits for data.
+                If SerialPort1.BytesToRead > 0 Then strInput = SerialPort1.ReadExisting
             Catch ex As Exception
                 Do
 309:                mErrTF = True

@@ -390,6 +390,7 @@ Partial Public Class frmSetting
         ' that box's TextChanged, which can mark the factor section again.
         If chkFchange.Checked = True Then
             grpFactor.Enabled = True
+            butFchange.Enabled = True
         ElseIf chkFchange.Checked = False Then
             grpFactor.Enabled = False
             If txtToolID.Text <> "" Then
