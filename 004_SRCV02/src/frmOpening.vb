@@ -91,6 +91,7 @@ Public Class frmOpening
                 Input(1, pstrPCbatchsize)
                 FileClose(1)
             Catch ex As Exception
+                FileClose(1)
                 LngMSG = vbCritical
                 STR_MSG = strPass_Erro
                 STR_TITLE = strErro & "No.101"

@@ -86,6 +86,7 @@ Public Class frmPass
             Write(1, SavePassF)
             FileClose(1)
         Catch pError As Exception
+            FileClose(1)
             lblNote.Text = titleMsg
             Me.Cursor = Cursors.Default
             Exit Sub

@@ -166,7 +166,7 @@ Partial Public Class frmSetting
 				mIntTEMPx = -1 * (mIntTEMPx + mIntValueTemp)
 				
 				mStrTEMPx = Hex(mIntTEMPx)
-				mIntTEMP = Len(mStrTEMPx)
+				mIntTEMP2 = Len(mStrTEMPx)
 				If mIntTEMP2 >= 2 Then
 					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, 2)
 				ElseIf mIntTEMP2 < 2 Then 
@@ -197,6 +197,8 @@ Partial Public Class frmSetting
 		
 		    ElseIf mIntValueTemp - mIntDatanosta = 2 Or mIntValueTemp - mIntDatanosta = -13 Then 
 			
+			' Text that is not a number counts as 0, which is sent as the least factor, 1.5.
+			If Not IsNumeric(txtRfactor.Text) Then txtRfactor.Text = "0"
 			If CDbl(txtRfactor.Text) <> mDblRfactor Then
 				
 				mIntTEMP = CDbl(txtRfactor.Text)
@@ -208,10 +210,10 @@ Partial Public Class frmSetting
 				mIntTEMP = Val(mStrTEMP) / 2
 				
 				' The 34.5 cap keeps the encoded byte within two hex digits: 34.5 / 13.5 * 100 =
-				' 255.6, truncated to 255. An entry that rounds to 0 becomes 1.5.
+				' 255.6, truncated to 255. An entry that rounds to 0 or less becomes 1.5.
 				If (mIntTEMP) > 34.5 Then
 					mIntTEMP = 34.5
-				ElseIf mIntTEMP = 0 Then 
+				ElseIf mIntTEMP <= 0 Then 
 					mIntTEMP = 1.5
 				End If
 				txtRfactor.Text = Format(mIntTEMP, "0.0")
@@ -338,13 +340,16 @@ Partial Public Class frmSetting
 		
 		    ElseIf mIntValueTemp - mIntDatanosta = 4 Or mIntValueTemp - mIntDatanosta = -11 Then 
 			
-			' Only an upper clamp applies here, so a non-numeric or zero entry is sent as 00.
+			' The clamp is 0 to 255, so a non-numeric or zero entry is sent as 00.
 			If Val(txtGfactor.Text) <> mDblGfactor Then
 				
 				mIntTEMP = Val(txtGfactor.Text)
 				
 				If mIntTEMP > 255 Then
 					mIntTEMP = 255
+					txtGfactor.Text = Format(mIntTEMP, "0")
+				ElseIf mIntTEMP < 0 Then 
+					mIntTEMP = 0
 					txtGfactor.Text = Format(mIntTEMP, "0")
 				End If
 				
@@ -697,10 +702,9 @@ Partial Public Class frmSetting
 				
 				mIntTEMP2 = InStr(mStrTEMP, mStrToolCalibFacInitializing)
 				If mIntTEMP2 = 0 Then
-					txtStatus.Text = (mStrTEMP & vbNewLine & mStrToolTorqueCalibFacStored)
-					txtStatus.AppendText(mStrTEMP & vbNewLine & mStrToolTorqueCalibFacStored)
+					txtStatus.AppendText(vbNewLine & mStrToolTorqueCalibFacStored)
 				ElseIf mIntTEMP2 <> 0 Then 
-					txtStatus.AppendText(mStrTEMP & vbNewLine & mStrToolCalibFacInitialized)
+					txtStatus.AppendText(vbNewLine & mStrToolCalibFacInitialized)
 				End If
 				
 			ElseIf Val(txtTfactor.Text) = 100 Then 
@@ -709,7 +713,7 @@ Partial Public Class frmSetting
 				mStrTEMP = txtStatus.Text
 				mIntTEMP2 = InStr(mStrTEMP, mStrToolCalibFacInitializing)
 				If mIntTEMP2 <> 0 Then
-					txtStatus.AppendText(mStrTEMP & vbNewLine & mStrToolCalibFacInitialized)
+					txtStatus.AppendText(vbNewLine & mStrToolCalibFacInitialized)
 				End If
 				
 			End If
@@ -717,7 +721,7 @@ Partial Public Class frmSetting
 			If (mDblRfactor <> CDbl(txtRfactor.Text)) Then
 				mDblRfactor = CDbl(txtRfactor.Text)
 				mStrTEMP = txtStatus.Text
-				txtStatus.AppendText(vbNewLine & mStrTEMP & "Motor number of turns was able to be stored.")
+				txtStatus.AppendText(vbNewLine & "Motor number of turns was able to be stored.")
 			End If
 			
 			
@@ -729,9 +733,9 @@ Partial Public Class frmSetting
 				
 				mIntTEMP2 = InStr(mStrTEMP, mStrToolCalibFacInitializing)
 				If mIntTEMP2 = 0 Then
-					txtStatus.AppendText(mStrTEMP & vbNewLine & mStrToolTorqueCalibFacStored)
+					txtStatus.AppendText(vbNewLine & mStrToolTorqueCalibFacStored)
 				ElseIf mIntTEMP2 <> 0 Then 
-					txtStatus.AppendText(mStrTEMP & vbNewLine & mStrToolCalibFacInitialized)
+					txtStatus.AppendText(vbNewLine & mStrToolCalibFacInitialized)
 				End If
 				
 				
@@ -741,7 +745,7 @@ Partial Public Class frmSetting
 				mStrTEMP = txtStatus.Text
 				mIntTEMP2 = InStr(mStrTEMP, mStrToolCalibFacInitializing)
 				If mIntTEMP2 <> 0 Then
-					txtStatus.AppendText(mStrTEMP & vbNewLine & mStrToolCalibFacInitialized)
+					txtStatus.AppendText(vbNewLine & mStrToolCalibFacInitialized)
 				End If
 				
 			End If

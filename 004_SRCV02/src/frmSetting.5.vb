@@ -93,9 +93,10 @@ Partial Public Class frmSetting
                 End If
 
             Case 1, -14
-                ' Text compared with a Double is converted as a number. Unlike Val, text that is
-                ' not a number raises an exception here and on the next line. Cases 6 and 7 work
-                ' the same way.
+                ' Text compared with a Double is converted as a number in the current culture.
+                ' Text that is not a number is first replaced by 0, as Val would read it, so that
+                ' the conversions here and in Case 11 do not throw. Cases 6 and 7 work the same way.
+                If Not IsNumeric(txtSetTorque.Text) Then txtSetTorque.Text = "0"
                 If txtSetTorque.Text <> mDblSetTorque Then
                     y = txtSetTorque.Text
                     ' The cap keeps y * 400 at most 32000 (7D00), inside the four-digit field. The
@@ -404,6 +405,7 @@ Partial Public Class frmSetting
                 ' Capped at 500 before the gear factor, then at 65535 so the hex fits four digits.
                 ' Hex rounds the Double to a whole number. Example: gear 200 and input 400 give
                 ' 80000, capped to 65535 (FFFF).
+                If Not IsNumeric(txtRunmin.Text) Then txtRunmin.Text = "0"
                 If txtRunmin.Text <> mDblRunmin Then
                     Dim TempLng1 As Double
                     TempLng1 = txtRunmin.Text
@@ -501,6 +503,7 @@ Partial Public Class frmSetting
             Case 7, -8
                 ' Same steps as Case 6 for the maximum speed, with TempLng1 and TempLng2 in
                 ' swapped roles.
+                If Not IsNumeric(txtRunmax.Text) Then txtRunmax.Text = "0"
                 If txtRunmax.Text <> mDblRunmax Then
                     Dim TempLng2 As Double
                     TempLng2 = txtRunmax.Text

@@ -69,9 +69,12 @@ Partial Public Class frmSetting
             Write(1, pstrPCbatchsize)
         End If
         FileClose(1)
-        ' Clearing the highlight shows that the settings now match the saved file.
-        butApply.BackColor = Color.Transparent
-        butApply2.BackColor = Color.Transparent
+        ' Clearing the highlight shows that the settings now match the saved file, so it stays
+        ' after a failed save.
+        If br = 0 Then
+            butApply.BackColor = Color.Transparent
+            butApply2.BackColor = Color.Transparent
+        End If
         On Error GoTo 0
         Cursor = Cursors.Default
     End Sub

@@ -42,7 +42,7 @@ Partial Public Class frmSetting
             Exit Sub
         End If
 
-        butTXD2.BackColor = System.Drawing.Color.Yellow
+        If Not e.Handled Then butTXD2.BackColor = System.Drawing.Color.Yellow
     End Sub
 
     ''' <summary>

@@ -38,7 +38,9 @@ Partial Public Class frmSetting
             Write(1, Pwdsaved)
             FileClose(1)
         Catch ex As Exception
+            FileClose(1)
             lblpass.Text = "File Error"
+            Me.Cursor = Cursors.Default
             Exit Sub
         End Try
 
@@ -198,8 +200,8 @@ Partial Public Class frmSetting
 #Region "COMM Ouotput"
     ''' <summary>
     ''' Sends mStrTXD, and does nothing while mErrTF is set. A failed write shows error No.310 until
-    ''' the user answers Yes, then reopens the port. A failed reopen goes back to the write. After a
-    ''' successful reopen the loop ends without writing mStrTXD again.
+    ''' the user answers Yes, then reopens the port. A failed reopen goes back to the write, and so
+    ''' does a successful one, which then writes mStrTXD again.
     ''' </summary>
     Private Sub CommOutput()
         If mErrTF = True Then Exit Sub
@@ -220,6 +222,7 @@ Partial Public Class frmSetting
                     If SerialPort1.IsOpen Then SerialPort1.Close()
                     SerialPort1.Open()
                     mErrTF = False
+                    Continue Do
                 Catch retryEx As Exception
                     mErrTF = True
                     Continue Do

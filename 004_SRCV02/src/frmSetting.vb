@@ -192,13 +192,13 @@ Partial Public Class frmSetting
         Input(1, strPCbatchF)
         FileClose(1)
         txtNewPassword.Text = strGetPassword
-        If Not strPCbatchF = 0 Or Not strPCbatchF = "" Then
+        If Val(strPCbatchF) <> 0 Then
             chkSavePassWord.Checked = True
         End If
         ' Any error raised from the file open down to here, including a missing file, shows "0" as
-        ' the password.
+        ' the password unless one was read.
         If Err.Number <> 0 Then
-            txtNewPassword.Text = "0"
+            If strGetPassword = "" Then txtNewPassword.Text = "0"
             Err.Clear()
         End If
 

@@ -4,7 +4,7 @@
 Public Class SettingTests
     Implements IDisposable
 
-    Private ReadOnly mTool As ToolLine
+    Private mTool As ToolLine
     Private ReadOnly mForm As frmSetting
 
     Public Sub New()
@@ -103,6 +103,59 @@ Public Class SettingTests
         LoadTool()
         Assert.Equal("100", mForm.txtTfactor.Text)
         Assert.Equal("50", mForm.txtIfactor.Text)
+    End Sub
+
+    <Fact>
+    Public Sub EmptyTorqueAndSpeedBoxesAreSentAsZero()
+        LoadTool()
+        mForm.TabSS.SelectedTab = mForm.TabPage2
+        mForm.txtSetTorque.Text = ""
+        RunUntil(Sub() mForm.butTXD.PerformClick(), "Tool setting data was able to be stored.")
+        mForm.TabSS.SelectedTab = mForm.TabPage6
+        mForm.txtRunmin.Text = ""
+        mForm.txtRunmax.Text = ""
+        RunUntil(Sub() mForm.butTXD2.PerformClick(), "Tool setting data was able to be stored.")
+        LoadTool()
+        Assert.Equal({"0.0", "0.00", "0.00"}, {mForm.txtSetTorque.Text, mForm.txtRunmin.Text, mForm.txtRunmax.Text})
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyRotationFactorIsSentAsItsLeastAndEachStoredFactorIsLoggedOnce()
+        Dim count = Function(text As String) Split(mForm.txtStatus.Text, text).Length - 1
+        LoadTool()
+        mForm.TabSS.SelectedTab = mForm.TabPage3
+        mForm.chkFchange.Checked = True
+        mForm.txtRfactor.Text = ""
+        RunUntil(Sub() mForm.butFchange.PerformClick(), "Tool Factor data was able to be stored.")
+        Assert.Equal("1.5", mForm.txtRfactor.Text)
+        Assert.Equal({1, 1}, {count("Tool Factor data is sending."), count("Motor number of turns was able to be stored.")})
+        mForm.txtTfactor.Text = "120"
+        mForm.txtIfactor.Text = "60"
+        RunUntil(Sub() mForm.butTapply.PerformClick(), "Tool Factor data was able to be stored.")
+        Assert.Equal({1, 2}, {count("Tool Factor data is sending."), count("Tool calibration factor was able to be stored.")})
+    End Sub
+
+    <Fact>
+    Public Sub AWriteThatFailsIsSentAgainOnceThePortReopens()
+        LoadTool()
+        Dim loadLog As String = mForm.txtStatus.Text
+        mTool.Dispose()
+        mTool = New ToolLine()
+        ToolLine.AnswerDialog(Sub(box) box.DialogResult = DialogResult.Yes, 50)
+        LoadTool()
+        Assert.Equal(loadLog, mForm.txtStatus.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ThePasswordFileGivesThePasswordAndTicksTheBoxOnlyForASavedOne()
+        For Each content As String In {"""5"",""0""", """5"""}
+            File.WriteAllText("px07.ini", content & vbCrLf)
+            Dim form As New frmSetting
+            form.Show()
+            Assert.Equal("5", form.txtNewPassword.Text)
+            Assert.False(form.chkSavePassWord.Checked)
+            form.Hide()
+        Next
     End Sub
 
     <Fact>

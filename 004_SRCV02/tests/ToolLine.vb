@@ -39,8 +39,8 @@ Public Class ToolLine
     End Function
 
     ''' <summary>Answers the next modal window (a dialog or a message box) with answer.</summary>
-    Public Shared Sub AnswerDialog(ByVal answer As Action(Of Form))
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
+    Public Shared Sub AnswerDialog(ByVal answer As Action(Of Form), Optional ByVal interval As Integer = 200)
+        Dim t As New System.Windows.Forms.Timer With {.Interval = interval}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
                                    If f.Modal Then
