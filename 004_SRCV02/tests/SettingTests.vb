@@ -57,18 +57,6 @@ Public Class SettingTests
     End Sub
 
     <Fact>
-    Public Sub ASentTorqueComesBackOnTheNextLoad()
-        LoadTool()
-        mForm.TabSS.SelectedTab = mForm.TabPage2
-        mForm.txtSetTorque.Text = "25.5"
-        RunUntil(Sub() mForm.butTXD.PerformClick(), "Tool setting data was able to be stored.")
-        Assert.Contains("Target torque was able to be stored.", mForm.txtStatus.Text)
-        mForm.txtSetTorque.Text = "1"
-        LoadTool()
-        Assert.Equal("25.5", mForm.txtSetTorque.Text)
-    End Sub
-
-    <Fact>
     Public Sub SentOptionsComeBackOnTheNextLoad()
         LoadTool()
         mForm.TabSS.SelectedTab = mForm.TabPage6
@@ -106,8 +94,16 @@ Public Class SettingTests
     End Sub
 
     <Fact>
-    Public Sub EmptyTorqueAndSpeedBoxesAreSentAsZero()
+    Public Sub ASentTorqueComesBackOnTheNextLoadAndEmptyTorqueAndSpeedBoxesAreSentAsZero()
         LoadTool()
+        mForm.TabSS.SelectedTab = mForm.TabPage2
+        mForm.txtSetTorque.Text = "25.5"
+        RunUntil(Sub() mForm.butTXD.PerformClick(), "Tool setting data was able to be stored.")
+        Assert.Contains("Target torque was able to be stored.", mForm.txtStatus.Text)
+        mForm.txtSetTorque.Text = "1"
+        LoadTool()
+        Assert.Equal("25.5", mForm.txtSetTorque.Text)
+
         mForm.TabSS.SelectedTab = mForm.TabPage2
         mForm.txtSetTorque.Text = ""
         RunUntil(Sub() mForm.butTXD.PerformClick(), "Tool setting data was able to be stored.")
