@@ -720,7 +720,6 @@ Partial Public Class frmSetting
 			
 			If (mDblRfactor <> CDbl(txtRfactor.Text)) Then
 				mDblRfactor = CDbl(txtRfactor.Text)
-				mStrTEMP = txtStatus.Text
 				txtStatus.AppendText(vbNewLine & "Motor number of turns was able to be stored.")
 			End If
 			
