@@ -6,7 +6,7 @@
 set -eu
 top=$(cd "$(dirname "$0")/../.." && pwd)
 port=${1:-COM1}
-cd "$top/004_SRCV02/src/bin/Debug/net48"
+cd "$top/SRCV02/src/bin/Debug/net48"
 socat pty,raw,echo=0,link="$port" pty,raw,echo=0,link=tool.pty &
 socat_pid=$!
 trap 'kill $socat_pid 2>/dev/null; rm -f "$port" tool.pty' EXIT
