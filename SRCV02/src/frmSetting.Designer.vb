@@ -219,6 +219,7 @@ Partial Class frmSetting
   Friend WithEvents txtTfactor As System.Windows.Forms.TextBox
   Friend WithEvents grpToolID As System.Windows.Forms.GroupBox
   Friend WithEvents grpReBatch As System.Windows.Forms.GroupBox
+  Private WithEvents grpBatchSize As System.Windows.Forms.GroupBox
   Friend WithEvents Grppass As System.Windows.Forms.GroupBox
   Friend WithEvents ButPasswod As System.Windows.Forms.Button
   Friend WithEvents Label1 As System.Windows.Forms.Label
