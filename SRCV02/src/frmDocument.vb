@@ -193,9 +193,9 @@ Public Class frmDocument
         tmrDate.Enabled = False
         If SerialPort1.IsOpen Then SerialPort1.Close()
 
-        Dim sFrmh As frmOpening
-        sFrmh = New frmOpening
-        sFrmh.Show()
+        Dim objFrmOpening As frmOpening
+        objFrmOpening = New frmOpening
+        objFrmOpening.Show()
     End Sub
 
 End Class

@@ -5,18 +5,18 @@ Imports Microsoft.Win32
 Partial Public Class frmSetting
     Inherits System.Windows.Forms.Form
 
-    Private br As Integer    'Error huddel
+    Private mIntApplyErr As Integer    'Error huddel
 
     Private Sub ButApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butApply.Click, butApply2.Click
-        Dim mstrMsg As String
-        Dim mstrMsg2 As String
+        Dim strMsg As String
+        Dim strMsg2 As String
         ' Language 1 selects the Italian texts, and any other value selects English.
         If pLanguageID = 1 Then
-            mstrMsg = "Errore Impostazione Contumacia."
-            mstrMsg2 = "Prego ricominciano SCRV02"
+            strMsg = "Errore Impostazione Contumacia."
+            strMsg2 = "Prego ricominciano SCRV02"
         Else
-            mstrMsg = "Default setting error."
-            mstrMsg2 = "Please restart SRCV02."
+            strMsg = "Default setting error."
+            strMsg2 = "Please restart SRCV02."
         End If
         Cursor = Cursors.WaitCursor
         ' The port is closed before the new port name is taken from cboCom1.
@@ -41,14 +41,14 @@ Partial Public Class frmSetting
         Err.Clear()
         FileOpen(1, pStrStatus, OpenMode.Output)
         If Err.Number Then
-            ' br makes the error box appear only once per run of failures. A successful save
-            ' resets it to 0.
-            If br = 0 Then
-                mMsg = mstrMsg & vbCr & mstrMsg2
+            ' mIntApplyErr makes the error box appear only once per run of failures. A successful
+            ' save resets it to 0.
+            If mIntApplyErr = 0 Then
+                mMsg = strMsg & vbCr & strMsg2
                 mButton = vbCritical
                 mTitle = mStrTitle & "No.303"
                 mResponse = MsgBox(mMsg, mButton, mTitle)
-                br = 1
+                mIntApplyErr = 1
                 Err.Clear()
             End If
         ElseIf Err.Number = 0 Then
@@ -59,7 +59,7 @@ Partial Public Class frmSetting
             Else
                 pStrChSavefileF = 1
             End If
-            br = 0                      'Error Reset
+            mIntApplyErr = 0                      'Error Reset
             ' The five fields are written in a fixed order as quoted, comma-separated values.
             ' Whatever reads pStrStatus must read them back in the same order.
             Write(1, pStrTransport)
@@ -71,7 +71,7 @@ Partial Public Class frmSetting
         FileClose(1)
         ' Clearing the highlight shows that the settings now match the saved file, so it stays
         ' after a failed save.
-        If br = 0 Then
+        If mIntApplyErr = 0 Then
             butApply.BackColor = Color.Transparent
             butApply2.BackColor = Color.Transparent
         End If
@@ -104,7 +104,7 @@ Partial Public Class frmSetting
         ' The next send reads this hex text back to step the sequence.
         mStrTXDatano = Hex(lngDatanoK)
 
-        If Not SerialPort1.IsOpen Then L_AxMSComm1()
+        If Not SerialPort1.IsOpen Then L_OpenPort()
         ' Both transfer counters start at zero before the timer is enabled and the request is
         ' sent.
         mLngTXMAXTime = 0
@@ -115,7 +115,7 @@ Partial Public Class frmSetting
         Cursor = Cursors.Default
         butFchange.BackColor = Color.Transparent
     End Sub
-    Private Sub butResetxtClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butReset.Click
+    Private Sub butReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butReset.Click
         Dim locStrMsg As String
         If pLanguageID = 1 Then
             locStrMsg = "Vuole inzializzazione fattore di calibrazione utensile?"
@@ -125,7 +125,7 @@ Partial Public Class frmSetting
             mStrTitleE = "SRCV02 "
         End If
         Cursor = Cursors.WaitCursor
-        If Not SerialPort1.IsOpen Then L_AxMSComm1()
+        If Not SerialPort1.IsOpen Then L_OpenPort()
         mMsg = locStrMsg
         ' 308 is 4 (Yes/No) + 48 (exclamation) + 256 (second button default), so No is
         ' preselected.
@@ -159,7 +159,7 @@ Partial Public Class frmSetting
         mIntDatanosta = lngDatanoK + mLngDatanoF * 16
         mStrTXDatano = Hex(lngDatanoK)
 
-        If Not SerialPort1.IsOpen Then L_AxMSComm1()
+        If Not SerialPort1.IsOpen Then L_OpenPort()
         mLngTXMAXTime = 0
         mLngTXTime = 0
         tmrRXD.Enabled = True
@@ -172,7 +172,7 @@ Partial Public Class frmSetting
         butRXD.Enabled = False
         butCancel.Enabled = False
         TabSS.Enabled = False
-        If Not SerialPort1.IsOpen Then L_AxMSComm1()
+        If Not SerialPort1.IsOpen Then L_OpenPort()
 
         Dim lngDatanoK As Long
         lngDatanoK = Val("&H" & mStrTXDatano)
@@ -188,7 +188,7 @@ Partial Public Class frmSetting
         mIntDatanosta = lngDatanoK + mLngDatanoF * 16
         mStrTXDatano = Hex(lngDatanoK)
         If Not SerialPort1.IsOpen Then
-            L_AxMSComm1()
+            L_OpenPort()
         End If
         mLngTXMAXTime = 0
         mLngTXTime = 0
@@ -221,7 +221,7 @@ Partial Public Class frmSetting
         mIntDatanosta = lngDatanoK + mLngDatanoF * 16
         mStrTXDatano = Hex(lngDatanoK)
 
-        If Not SerialPort1.IsOpen Then L_AxMSComm1()
+        If Not SerialPort1.IsOpen Then L_OpenPort()
         mLngTXMAXTime = 0
         mLngTXTime = 0
         tmrRXD.Enabled = True
@@ -260,10 +260,9 @@ Partial Public Class frmSetting
         If SerialPort1.IsOpen Then SerialPort1.Close()
         tmrDate.Enabled = False
 
-        Dim sFrmh As frmOpening
-        sFrmh = New frmOpening
-        sFrmh = New frmOpening
-        sFrmh.Show()
+        Dim objFrmOpening As frmOpening
+        objFrmOpening = New frmOpening
+        objFrmOpening.Show()
 
     End Sub
     Private Sub txtTfactor_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTfactor.TextChanged
@@ -283,7 +282,7 @@ Partial Public Class frmSetting
 
         butTapply.BackColor = Color.Yellow
     End Sub
-    Private Sub chkReBatchkClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkReBatch.Click
+    Private Sub chkReBatch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkReBatch.Click
 
     End Sub
     Private Sub chkPCconnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkPCconnect.Click
@@ -313,7 +312,7 @@ Partial Public Class frmSetting
         mStrTXDatano = Hex(lngDatanoK)
 
 
-        If Not SerialPort1.IsOpen Then L_AxMSComm1()
+        If Not SerialPort1.IsOpen Then L_OpenPort()
         mLngTXMAXTime = 0
         mLngTXTime = 0
         tmrRXD.Enabled = True

@@ -46,15 +46,15 @@ Partial Class frmSetting
   Private mStrNone As String
   Private mStrSearchingBluetooth As String
   Private mStrBluetoothConnectionSuccess As String
-  Private mStrBluetoothCconnectionFailure As String
+  Private mStrBluetoothConnectionFailure As String
   Private mStrPleaseLoadToolSetting As String
   Private mStrTitleE As String
   Private mStrChangeToolID As String
   Private mStrToolSettingDataLoading As String
   Private mStrToolIDwasLoaded As String
-  Private mstrTargetTqueTqueTolLoad As String
-  Private mStrTargetAngleToleLoaded As String
-  Private mStrOptionSettingLoad As String
+  Private mStrTargetTorqueTolLoaded As String
+  Private mStrTargetAngleTolLoaded As String
+  Private mStrOptionSettingLoaded As String
   Private mStrCheckCommuniStatus As String
   Private mStrToolSetDataSending As String
   Private mStrToolIDStored As String

@@ -322,9 +322,9 @@ Partial Public Class frmSetting
         mIntDatanosta = dblDatano + mLngDatanoF * 16
         ' Always a single hex digit, "1" to "F", which is what the next click reads back.
         mStrTXDatano = Hex(dblDatano)
-        ' L_AxMSComm1 is called only when the port is closed. An open port is reused as it is.
+        ' L_OpenPort is called only when the port is closed. An open port is reused as it is.
         If Me.SerialPort1.IsOpen = False Then
-            Call L_AxMSComm1()
+            Call L_OpenPort()
         End If
         ' Both counters are cleared before the timer is enabled, so each send starts counting from
         ' zero.

@@ -175,7 +175,7 @@ Partial Public Class frmSetting
                 '---------------------------------------------------------------------------
             ElseIf mLngDatanoF = 6 Then
                 '---------------------------------------------------------------------------
-                txtStatus.AppendText(vbCrLf & mStrSearchingBluetooth & vbCrLf & mStrBluetoothCconnectionFailure)
+                txtStatus.AppendText(vbCrLf & mStrSearchingBluetooth & vbCrLf & mStrBluetoothConnectionFailure)
                 '---------------------------------------------------------------------------
             ElseIf mLngDatanoF = 7 Then
                 '---------------------------------------------------------------------------
@@ -922,9 +922,9 @@ Partial Public Class frmSetting
                         tmrRXD.Enabled = False    'timer STOP
                         '---------------------------------------------------------------------------
                         txtStatus.AppendText(vbCrLf & mStrToolIDwasLoaded)
-                        txtStatus.AppendText(vbCrLf & mstrTargetTqueTqueTolLoad)
-                        txtStatus.AppendText(vbCrLf & mStrTargetAngleToleLoaded)
-                        txtStatus.AppendText(vbCrLf & mStrOptionSettingLoad)
+                        txtStatus.AppendText(vbCrLf & mStrTargetTorqueTolLoaded)
+                        txtStatus.AppendText(vbCrLf & mStrTargetAngleTolLoaded)
+                        txtStatus.AppendText(vbCrLf & mStrOptionSettingLoaded)
                         '---------------------------------------------------------------------------
                         L_RERXD()
                         Exit Sub
@@ -1071,7 +1071,7 @@ Partial Public Class frmSetting
                         ElseIf Val(strAN) = 1 Then
                             txtStatus.AppendText(vbCrLf & mStrSearchingBluetooth & vbCrLf & mStrBluetoothConnectionSuccess)
                         ElseIf Val(strAN) = 2 Then
-                            txtStatus.AppendText(vbCrLf & mStrSearchingBluetooth & vbCrLf & mStrBluetoothCconnectionFailure)
+                            txtStatus.AppendText(vbCrLf & mStrSearchingBluetooth & vbCrLf & mStrBluetoothConnectionFailure)
                         End If
                         butRetxd.BackColor = Color.Transparent
                         grpToolConnect.Enabled = True

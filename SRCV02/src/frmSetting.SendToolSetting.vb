@@ -5,8 +5,8 @@ Partial Public Class frmSetting
     Inherits System.Windows.Forms.Form
 
     ' The option word Case 5 builds and Case 11 stores, and the flag Case 11 sets on a change.
-    Private ChkTempOPT As String
-    Private TempLng3 As Long
+    Private mStrNewOption As String
+    Private mLngChanged As Long
 
     ''' <summary>
     ''' Builds and sends the frame for the current step of a settings transfer. The step is how far
@@ -350,20 +350,20 @@ Partial Public Class frmSetting
                 If TempOpt <> Val("&H" + mStrOption) Then
 
 
-                    ' ChkTempOPT is not local. Case 11 compares it with mStrOption and stores it,
+                    ' mStrNewOption is not local. Case 11 compares it with mStrOption and stores it,
                     ' so this step must run before Case 11.
-                    ChkTempOPT = Hex(TempOpt)
-                    x = Len(ChkTempOPT)
+                    mStrNewOption = Hex(TempOpt)
+                    x = Len(mStrNewOption)
                     If x = 0 Then
-                        ChkTempOPT = "0000"
+                        mStrNewOption = "0000"
                     ElseIf x = 1 Then
-                        ChkTempOPT = "000" + ChkTempOPT
+                        mStrNewOption = "000" + mStrNewOption
                     ElseIf x = 2 Then
-                        ChkTempOPT = "00" + ChkTempOPT
+                        mStrNewOption = "00" + mStrNewOption
                     ElseIf x = 3 Then
-                        ChkTempOPT = "0" + ChkTempOPT
+                        mStrNewOption = "0" + mStrNewOption
                     ElseIf x >= 4 Then
-                        ChkTempOPT = ChkTempOPT
+                        mStrNewOption = mStrNewOption
                     End If
 
                     Dim TempLng3 As Double
@@ -382,14 +382,14 @@ Partial Public Class frmSetting
 
                     mLngTXTime = 0
 
-                    mStrTXD = "L1" + mStrTXDatano + "$O" + ChkTempOPT + "$S" + mStrTXSUM + "$%"
+                    mStrTXD = "L1" + mStrTXDatano + "$O" + mStrNewOption + "$S" + mStrTXSUM + "$%"
                     If SerialPort1.IsOpen = True Then
                         CommOutput()
                     End If
                 ElseIf TempOpt = Val("&H" + mStrOption) Then
                     ' Set even when nothing changed, so that Case 11 sees no option change and
                     ' keeps the current word.
-                    ChkTempOPT = mStrOption
+                    mStrNewOption = mStrOption
 
                     Datano = Datano - mLngDatanoF * 16
                     If Datano < 15 Then
@@ -726,7 +726,7 @@ Partial Public Class frmSetting
 
                     Me.txtStatus.AppendText(vbCrLf + mStrToolIDStored) 'Tool ID number was stored.
 
-                    TempLng3 = 1
+                    mLngChanged = 1
                 End If
                 ' The stored torque is shown back with one decimal.
                 If mDblSetTorque <> txtSetTorque.Text Then
@@ -736,14 +736,14 @@ Partial Public Class frmSetting
 
                     Me.txtStatus.AppendText(vbCrLf + mStrTargetTorqueStored)  'Target torque was stored.
 
-                    TempLng3 = 1
+                    mLngChanged = 1
                 End If
                 If mDblAllowed <> Val(txtAllowed.Text) Then
                     mDblAllowed = Val(txtAllowed.Text)
 
                     Me.txtStatus.AppendText(vbCrLf + mStrTargetTorqueToleranceStored)  'Target torque tolerance was stored.
 
-                    TempLng3 = 1
+                    mLngChanged = 1
                 End If
                 ' The limits are recomputed on every pass, whether or not anything changed.
                 ' Example: torque 20 at 10 % gives 18 and 22.
@@ -754,23 +754,23 @@ Partial Public Class frmSetting
 
                     Me.txtStatus.AppendText(vbCrLf + mStrTargetAngleStored)  'Target angle was stored.
 
-                    TempLng3 = 1
+                    mLngChanged = 1
                 End If
                 If mDblAngleAllowed <> Val(txtAngleAllowed.Text) Then
                     mDblAngleAllowed = Val(txtAngleAllowed.Text)
 
                     Me.txtStatus.AppendText(vbCrLf + mStrTargetAngleTolStored)  'Target angle tolerance was stored.
 
-                    TempLng3 = 1
+                    mLngChanged = 1
                 End If
                 mDblLowerA = mDblSetAngle * (100 - mDblAngleAllowed) * 0.01
                 mDblUpperA = mDblSetAngle * (100 + mDblAngleAllowed) * 0.01
                 ' The option word, both speeds, run start and batch size are stored together under
                 ' one status message when any one of them differs.
-                If mStrOption <> ChkTempOPT Or mDblRunmin <> txtRunmin.Text Or mDblRunmax <> txtRunmax.Text Or mDblRunstart <> Val(txtRunstart.Text) Or mLngBatchsize <> Val(txtBatchSize.Text) Then
+                If mStrOption <> mStrNewOption Or mDblRunmin <> txtRunmin.Text Or mDblRunmax <> txtRunmax.Text Or mDblRunstart <> Val(txtRunstart.Text) Or mLngBatchsize <> Val(txtBatchSize.Text) Then
 
                     'Store option setting
-                    mStrOption = ChkTempOPT
+                    mStrOption = mStrNewOption
 
                     ' This keeps the Mid calls below reading four digits. Mid past the end of a
                     ' shorter string gives an empty digit, which reads as 0.
@@ -880,7 +880,7 @@ Partial Public Class frmSetting
 
                     Me.txtStatus.AppendText(vbCrLf + mStrOptionSettingStored)  'Option setting was stored.
 
-                    TempLng3 = 1
+                    mLngChanged = 1
 
 
                 End If

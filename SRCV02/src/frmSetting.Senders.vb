@@ -6,7 +6,7 @@ Partial Public Class frmSetting
     ''' Opens SerialPort1 on the chosen port pStrTransport. A port that cannot be opened shows the
     ''' COM port error.
     ''' </summary>
-    Private Sub L_AxMSComm1()
+    Private Sub L_OpenPort()
         Try
             If SerialPort1.IsOpen Then SerialPort1.Close()
             SerialPort1.PortName = pStrTransport
@@ -82,7 +82,7 @@ Partial Public Class frmSetting
         mLngDatanoF = lngMode
         mIntDatanosta = lngDatanoK + mLngDatanoF * 16
         mStrTXDatano = Hex(lngDatanoK)
-        If Not SerialPort1.IsOpen Then L_AxMSComm1()
+        If Not SerialPort1.IsOpen Then L_OpenPort()
         mLngTXMAXTime = 0
         mLngTXTime = 0
         tmrRXD.Enabled = True

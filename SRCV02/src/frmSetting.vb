@@ -29,12 +29,12 @@ Partial Public Class frmSetting
             mStrNone = "Nessuno"
             mStrSearchingBluetooth = "Ricerca connessione Bluetooth."
             mStrBluetoothConnectionSuccess = "Connessione Bluetooth avvenuta con successo."
-            mStrBluetoothCconnectionFailure = "Connessione Bluetooth fallita."
+            mStrBluetoothConnectionFailure = "Connessione Bluetooth fallita."
             mStrToolSettingDataLoading = "Caricamento in corso dati impostazione utensile."
             mStrToolIDwasLoaded = "ID utensile caricato con successo."
-            mstrTargetTqueTqueTolLoad = "Coppia nominale e tolleranza coppia nominale caricati con successo."
-            mStrTargetAngleToleLoaded = "Aangolo nominale e tolleranza angolo nominale  caricati con successo."
-            mStrOptionSettingLoad = "Opzione impostazione caricata con successo."
+            mStrTargetTorqueTolLoaded = "Coppia nominale e tolleranza coppia nominale caricati con successo."
+            mStrTargetAngleTolLoaded = "Aangolo nominale e tolleranza angolo nominale  caricati con successo."
+            mStrOptionSettingLoaded = "Opzione impostazione caricata con successo."
             mStrCouldNotLoadToolSet = "Impossibile caricare impostazione utensile."
             mStrCheckCommuniStatus = "Prego Controllare lo stato di comunicazione."
             mStrToolSetDataSending = "Invio dati impostazione utensile in corso."
@@ -85,12 +85,12 @@ Partial Public Class frmSetting
             mStrNone = "None"
             mStrSearchingBluetooth = "Searching Bluetooth connection..."
             mStrBluetoothConnectionSuccess = "Bluetooth connection successful."
-            mStrBluetoothCconnectionFailure = "Bluetooth connection failure."
+            mStrBluetoothConnectionFailure = "Bluetooth connection failure."
             mStrToolSettingDataLoading = "Tool setting data is loading."
             mStrToolIDwasLoaded = "Tool ID was able to be loaded."
-            mstrTargetTqueTqueTolLoad = "Target torque and target torque tolerance was able to be loaded."
-            mStrTargetAngleToleLoaded = "Target angle and target angle tolerance was able to be loaded."
-            mStrOptionSettingLoad = "Option setting was able to be loaded."
+            mStrTargetTorqueTolLoaded = "Target torque and target torque tolerance was able to be loaded."
+            mStrTargetAngleTolLoaded = "Target angle and target angle tolerance was able to be loaded."
+            mStrOptionSettingLoaded = "Option setting was able to be loaded."
             mStrCouldNotLoadToolSet = "Could not load the tool setting."
             mStrCheckCommuniStatus = "Please check the communication status."
             mStrToolSetDataSending = "Tool setting data is sending."
@@ -285,7 +285,7 @@ Partial Public Class frmSetting
     ''' <summary>
     ''' Any change to the backup option marks Apply as pending.
     ''' </summary>
-    Private Sub CheBackupFile_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkBackupfile.CheckedChanged
+    Private Sub chkBackupfile_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkBackupfile.CheckedChanged
         butApply.BackColor = Color.Yellow
 
     End Sub
