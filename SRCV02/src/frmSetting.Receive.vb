@@ -11,78 +11,78 @@ Partial Public Class frmSetting
         Dim lngDataEndC As Long
         Dim strDB As String
         Dim lngByte As Integer
-        Dim strAA As String = ""
-        Dim strAB As String
-        Dim strAD As String
-        Dim strAE As String
-        Dim strAF As String
-        Dim strAM As String = ""
-        Dim strAN As String
-        Dim strAO As String = ""
-        Dim strAQ As String = ""
-        Dim strAR As String
-        Dim strAS As String = ""
-        Dim strAX As String
-        Dim strAY As String
-        Dim strAZ As String
-        Dim strBA As String
-        Dim strBB As String
-        Dim strBC As String
-        Dim strBD As String
-        Dim strBE As String
-        Dim strBF As String
-        Dim strBK As String
-        Dim strBL As String
-        Dim strBP As String
-        Dim strBW As String
+        Dim strToolID As String = ""
+        Dim strRunmin As String
+        Dim strRunmax As String
+        Dim strOption As String
+        Dim strRunstart As String
+        Dim strSetTorque As String = ""
+        Dim strTfactor As String
+        Dim strAllowed As String = ""
+        Dim strSetAngle As String = ""
+        Dim strBTOption As String
+        Dim strAngleAllowed As String = ""
+        Dim strJfactor As String
+        Dim strGear As String
+        Dim strRfactor As String
+        Dim strIfactor As String
+        Dim strReOption As String
+        Dim strGfactor As String
+        Dim strDfactor As String
+        Dim strDatano As String
+        Dim strAfactor As String
+        Dim strReBatchsize As String
+        Dim strSum As String
+        Dim strBatchsize As String
+        Dim strCfactor As String
         Dim lngTotal As Long
         Dim lngData As Long
-        Dim dblData1 As Double
-        Dim dblData2 As Double
-        Dim dblData3 As Double
-        Dim dblData4 As Double
-        Dim dblData5 As Double
-        Dim dblData6 As Double
-        Dim dblData7 As Double
-        Dim dblData8 As Double
-        Dim dblData9 As Double
-        Dim dblData10 As Double
-        Dim dblData11 As Double
-        Dim dblData12 As Double
-        Dim dblData13 As Double
-        Dim dblData14 As Double
-        Dim dblData15 As Double
-        Dim dblData16 As Double
-        Dim dblData17 As Double
-        Dim dblData18 As Double
-        Dim dblData19 As Double
-        Dim dblData20 As Double
-        Dim dblData21 As Double
-        Dim intomax As Long
-        Dim lngStarP As Long
-        Dim lngIPMode As Double
-        Dim X1 As Double
-        Dim strMBZ As String
+        Dim dblToolID As Double
+        Dim dblSetTorque As Double
+        Dim dblAllowed As Double
+        Dim dblSetAngle As Double
+        Dim dblAngleAllowed As Double
+        Dim dblGfactor As Double
+        Dim dblAfactor As Double
+        Dim dblCfactor As Double
+        Dim dblOption As Double
+        Dim dblTfactor As Double
+        Dim dblJfactor As Double
+        Dim dblIfactor As Double
+        Dim dblRunmin As Double
+        Dim dblRunmax As Double
+        Dim dblRfactor As Double
+        Dim dblDfactor As Double
+        Dim dblReOption As Double
+        Dim dblReBatchsize As Double
+        Dim dblBTOption As Double
+        Dim dblDatano As Double
+        Dim dblSum As Double
+        Dim lngRunstart As Long
+        Dim lngValue As Long
+        Dim dblTXDatano As Double
+        Dim dblGear As Double
+        Dim strRounded As String
         Dim lngStartL As Long
-        strAE = ""
-        strAB = ""
-        strAD = ""
-        strAF = ""
-        strBP = ""
-        strAN = ""
-        strAZ = ""
-        strBA = ""
-        strAY = ""
-        strBC = ""
-        strBF = ""
-        strBW = ""
-        strAX = ""
-        strBD = ""
-        strBB = ""
-        strBK = ""
-        strAR = ""
-        strBE = ""
-        strBL = ""
+        strOption = ""
+        strRunmin = ""
+        strRunmax = ""
+        strRunstart = ""
+        strBatchsize = ""
+        strTfactor = ""
+        strRfactor = ""
+        strIfactor = ""
+        strGear = ""
+        strGfactor = ""
+        strAfactor = ""
+        strCfactor = ""
+        strJfactor = ""
+        strDfactor = ""
+        strReOption = ""
+        strReBatchsize = ""
+        strBTOption = ""
+        strDatano = ""
+        strSum = ""
         '-----------------------------------------------
         '   TXD time over
         mLngTXMAXTime = mLngTXMAXTime + 1
@@ -271,272 +271,272 @@ Partial Public Class frmSetting
             ' lacks the tag, the later frame's value is taken. None of the tag characters is a hex
             ' digit, so a hex value cannot be mistaken for a tag.
             If lngByte <= 0 Then    'Q=Tool ID
-                strAA = ""
+                strToolID = ""
             ElseIf lngByte > 0 Then
                 ' If no "$" follows the tag, InStr returns 0, the length becomes negative, and the
                 ' field is left empty. A tag immediately followed by "$" also gives an empty
                 ' field.
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strAA = ""
+                    strToolID = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strAA = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strToolID = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             '       ID loading process
             lngByte = InStr(1, mStrRXD, "T")
             If lngByte <= 0 Then    'T=Set torque
-                strAM = ""
+                strSetTorque = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strAM = ""
+                    strSetTorque = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strAM = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strSetTorque = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "U")
             If lngByte <= 0 Then    'U=Torque allowed
-                strAO = ""
+                strAllowed = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strAO = ""
+                    strAllowed = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strAO = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strAllowed = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "W")
             If lngByte <= 0 Then    'W=Set angle
-                strAQ = ""
+                strSetAngle = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strAQ = ""
+                    strSetAngle = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strAQ = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strSetAngle = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "Y")
             If lngByte <= 0 Then    'Y=Angle allowed
-                strAS = ""
+                strAngleAllowed = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strAS = ""
+                    strAngleAllowed = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strAS = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strAngleAllowed = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             '----------------------------------------------
             lngByte = InStr(1, mStrRXD, "O")
             If lngByte <= 0 Then    'O=Option Setting
-                strAE = ""
+                strOption = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strAE = ""
+                    strOption = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strAE = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strOption = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             '----------------------------------------------
             lngByte = InStr(1, mStrRXD, "?")
             If lngByte <= 0 Then    '?=T factor
-                strAN = ""
+                strTfactor = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strAN = ""
+                    strTfactor = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strAN = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strTfactor = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "H")
             If lngByte <= 0 Then    'H= R factor
-                strAZ = ""
+                strRfactor = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strAZ = ""
+                    strRfactor = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strAZ = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strRfactor = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "I")
             If lngByte <= 0 Then    'I=I factor
-                strBA = ""
+                strIfactor = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strBA = ""
+                    strIfactor = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strBA = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strIfactor = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "G")
             If lngByte <= 0 Then    'G= Gear Setting 
-                strAY = ""
+                strGear = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strAY = ""
+                    strGear = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strAY = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strGear = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "K")
             If lngByte <= 0 Then    'K= G factor
-                strBC = ""
+                strGfactor = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strBC = ""
+                    strGfactor = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strBC = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strGfactor = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "P")
             If lngByte <= 0 Then    'P= A factor
-                strBF = ""
+                strAfactor = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strBF = ""
+                    strAfactor = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strBF = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strAfactor = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "M")
             If lngByte <= 0 Then    'M= C factor
-                strBW = ""
+                strCfactor = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strBW = ""
+                    strCfactor = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strBW = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strCfactor = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "J")
             If lngByte <= 0 Then    'J= j factor
-                strAX = ""
+                strJfactor = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strAX = ""
+                    strJfactor = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strAX = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strJfactor = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "N")
             If lngByte <= 0 Then    'N= d factor
-                strBD = ""
+                strDfactor = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strBD = ""
+                    strDfactor = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strBD = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strDfactor = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "g")
             If lngByte <= 0 Then    'g= run min
-                strAB = ""
+                strRunmin = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strAB = ""
+                    strRunmin = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strAB = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strRunmin = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "h")
             If lngByte <= 0 Then    'h= run max
-                strAD = ""
+                strRunmax = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strAD = ""
+                    strRunmax = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strAD = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strRunmax = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "i")
             If lngByte <= 0 Then    'i= run start
-                strAF = ""
+                strRunstart = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strAF = ""
+                    strRunstart = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strAF = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strRunstart = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "j")
             If lngByte <= 0 Then    'j= batch size
-                strBP = ""
+                strBatchsize = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strBP = ""
+                    strBatchsize = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strBP = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strBatchsize = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "V")
             If lngByte <= 0 Then    'V=Receiver option
-                strBB = ""
+                strReOption = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strBB = ""
+                    strReOption = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strBB = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strReOption = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "X")
             If lngByte <= 0 Then    'X=Receiver batch size
-                strBK = ""
+                strReBatchsize = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strBK = ""
+                    strReBatchsize = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strBK = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strReBatchsize = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "Z")
             If lngByte <= 0 Then    'Z=Transmitter option
-                strAR = ""
+                strBTOption = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strAR = ""
+                    strBTOption = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strAR = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strBTOption = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "L") 'L = Data No.
             If lngByte <= 0 Then
-                strBE = ""
+                strDatano = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strBE = ""
+                    strDatano = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strBE = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strDatano = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             lngByte = InStr(1, mStrRXD, "S")
             If lngByte <= 0 Then
-                strBL = ""
+                strSum = ""
             ElseIf lngByte > 0 Then
                 lngDataEndC = InStr(lngByte, mStrRXD, "$")
                 If (lngDataEndC - lngByte - 1) <= 0 Then
-                    strBL = ""
+                    strSum = ""
                 ElseIf (lngDataEndC - lngByte - 1) > 0 Then
-                    strBL = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
+                    strSum = Mid(mStrRXD, lngByte + 1, lngDataEndC - lngByte - 1)
                 End If
             End If
             ''''''''''''''''''''''''''''''''''''''''''
@@ -548,83 +548,83 @@ Partial Public Class frmSetting
             ' frame stay in mStrRXD for the next tick.
             mStrRXD = Mid(mStrRXD, lngByte + 1, lngStartL)
             '--------------------------------------------------------------------------------------------
-            dblData1 = Val("&H" & strAA & "&")  'Q data
-            lngData = dblData1
+            dblToolID = Val("&H" & strToolID & "&")  'Q data
+            lngData = dblToolID
             'Checksum work
-            dblData2 = Val("&H" & strAM & "&")  'Set torque
-            lngData = lngData + dblData2
+            dblSetTorque = Val("&H" & strSetTorque & "&")  'Set torque
+            lngData = lngData + dblSetTorque
             '-------------------------------------------------------------------------------------------
-            dblData2 = dblData2 / 400
-            dblData3 = Val("&H" & strAO & "&")  'Torque allowed
-            lngData = lngData + dblData3
-            dblData4 = Val("&H" & strAQ & "&")  'Set angle
-            lngData = lngData + dblData4
-            dblData5 = Val("&H" & strAS & "&")  'Angle allowed
-            lngData = lngData + dblData5
-            dblData9 = Val("&H" & strAE & "&")  'Option
-            lngData = lngData + dblData9
-            dblData13 = Val("&H" & strAB & "&")  'run min
-            lngData = lngData + dblData13
-            dblData14 = Val("&H" & strAD & "&")  'run max 
-            lngData = lngData + dblData14
-            intomax = Val("&H" & strAF & "&")  'run start 
-            lngData = intomax + lngData
-            lngStarP = Val("&H" & strBP & "&") 'Batch size
-            lngData = lngStarP + lngData
-            dblData10 = Val("&H" & strAN & "&")  'T factor
-            lngData = lngData + dblData10
-            X1 = Val("&H" & strAY & "&") 'gear
-            lngData = lngData + X1
+            dblSetTorque = dblSetTorque / 400
+            dblAllowed = Val("&H" & strAllowed & "&")  'Torque allowed
+            lngData = lngData + dblAllowed
+            dblSetAngle = Val("&H" & strSetAngle & "&")  'Set angle
+            lngData = lngData + dblSetAngle
+            dblAngleAllowed = Val("&H" & strAngleAllowed & "&")  'Angle allowed
+            lngData = lngData + dblAngleAllowed
+            dblOption = Val("&H" & strOption & "&")  'Option
+            lngData = lngData + dblOption
+            dblRunmin = Val("&H" & strRunmin & "&")  'run min
+            lngData = lngData + dblRunmin
+            dblRunmax = Val("&H" & strRunmax & "&")  'run max 
+            lngData = lngData + dblRunmax
+            lngRunstart = Val("&H" & strRunstart & "&")  'run start 
+            lngData = lngRunstart + lngData
+            lngValue = Val("&H" & strBatchsize & "&") 'Batch size
+            lngData = lngValue + lngData
+            dblTfactor = Val("&H" & strTfactor & "&")  'T factor
+            lngData = lngData + dblTfactor
+            dblGear = Val("&H" & strGear & "&") 'gear
+            lngData = lngData + dblGear
             ' The gear is sent as five times its value. Example: raw 366 gives 73.2.
-            X1 = X1 / 5
+            dblGear = dblGear / 5
             ' 38.7 × 5 is not a whole number, so the raw value 194 (38.8) is mapped to 38.7. The
             ' gear list and model table below only recognise 38.7.
-            If X1 = 38.8 Then
-                X1 = 38.7
+            If dblGear = 38.8 Then
+                dblGear = 38.7
             End If
             '------------------------------------------
-            dblData15 = Val("&H" & strAZ & "&")  ' R factor setting
-            lngData = lngData + dblData15
+            dblRfactor = Val("&H" & strRfactor & "&")  ' R factor setting
+            lngData = lngData + dblRfactor
             ' The threshold uses the corrected gear, so 38.7 takes the first branch. A missing
             ' gear field (0) also takes the first branch.
-            If X1 <= 38.7 Then
-                dblData15 = (dblData15 * 22.5 / 100) * 2
-            ElseIf X1 > 38.7 Then
+            If dblGear <= 38.7 Then
+                dblRfactor = (dblRfactor * 22.5 / 100) * 2
+            ElseIf dblGear > 38.7 Then
                 ' 13.5 / 22.5 is 0.6, the same ratio as between the two C factor divisors below.
-                dblData15 = (dblData15 * 13.5 / 100) * 2
+                dblRfactor = (dblRfactor * 13.5 / 100) * 2
             End If
-            strMBZ = Format(dblData15, "0")
-            dblData15 = Val(strMBZ) / 2
+            strRounded = Format(dblRfactor, "0")
+            dblRfactor = Val(strRounded) / 2
             '----------------------------------------------
-            dblData12 = Val("&H" & strBA & "&")  'I factor
-            lngData = lngData + dblData12
-            dblData6 = Val("&H" & strBC & "&")  'G factor
-            lngData = lngData + dblData6
-            dblData7 = Val("&H" & strBF & "&")  'A factor
-            lngData = lngData + dblData7
-            dblData8 = Val("&H" & strBW & "&")  'C factor
-            lngData = lngData + dblData8
-            If X1 <= 38.7 Then
+            dblIfactor = Val("&H" & strIfactor & "&")  'I factor
+            lngData = lngData + dblIfactor
+            dblGfactor = Val("&H" & strGfactor & "&")  'G factor
+            lngData = lngData + dblGfactor
+            dblAfactor = Val("&H" & strAfactor & "&")  'A factor
+            lngData = lngData + dblAfactor
+            dblCfactor = Val("&H" & strCfactor & "&")  'C factor
+            lngData = lngData + dblCfactor
+            If dblGear <= 38.7 Then
                 ' Fix(x + 0.5) rounds half up for non-negative values. Example: raw 855 / 8.5504 =
                 ' 99.995, which gives 100.
-                dblData8 = Fix(dblData8 / 8.550400000000002 + 0.5)
-            ElseIf X1 > 38.7 Then
-                dblData8 = Fix(dblData8 / 5.130240000000001 + 0.5)
+                dblCfactor = Fix(dblCfactor / 8.550400000000002 + 0.5)
+            ElseIf dblGear > 38.7 Then
+                dblCfactor = Fix(dblCfactor / 5.130240000000001 + 0.5)
             End If
-            dblData11 = Val("&H" & strAX & "&")  'J factor
-            lngData = lngData + dblData11
-            dblData16 = Val("&H" & strBD & "&") 'd factor
-            lngData = lngData + dblData16
-            dblData17 = Val("&H" & strBB & "&")  'Receiver option
-            lngData = lngData + dblData17
-            dblData18 = Val("&H" & strBK & "&")  'Receiver batch size
-            lngData = lngData + dblData18
-            dblData19 = Val("&H" & strAR & "&")  'Transmitter option
-            lngData = lngData + dblData19
-            dblData20 = Val("&H" & strBE & "&")  'Data No.
-            lngData = lngData + dblData20
-            dblData21 = Val("&H" & strBL & "&")
-            lngData = lngData + dblData21
+            dblJfactor = Val("&H" & strJfactor & "&")  'J factor
+            lngData = lngData + dblJfactor
+            dblDfactor = Val("&H" & strDfactor & "&") 'd factor
+            lngData = lngData + dblDfactor
+            dblReOption = Val("&H" & strReOption & "&")  'Receiver option
+            lngData = lngData + dblReOption
+            dblReBatchsize = Val("&H" & strReBatchsize & "&")  'Receiver batch size
+            lngData = lngData + dblReBatchsize
+            dblBTOption = Val("&H" & strBTOption & "&")  'Transmitter option
+            lngData = lngData + dblBTOption
+            dblDatano = Val("&H" & strDatano & "&")  'Data No.
+            lngData = lngData + dblDatano
+            dblSum = Val("&H" & strSum & "&")
+            lngData = lngData + dblSum
             strDB = Hex(lngData)
             ' HEX --> DEC change
             '               Checksum process
@@ -643,61 +643,61 @@ Partial Public Class frmSetting
                     ' The expected data number puts the mode in the high hex digit and the
                     ' sequence in the low one. Example: mode 4 with mStrTXDatano "3" expects &H43
                     ' = 67. For mode 0 it is just the sequence.
-                    lngIPMode = Val("&H" & mStrTXDatano) + mLngDatanoF * 16
+                    dblTXDatano = Val("&H" & mStrTXDatano) + mLngDatanoF * 16
                     ' Mode 0 needs two replies. The first, numbered mIntDatanosta, supplies ID,
                     ' torque, angle, option, run and batch values. These are stored in members and
                     ' the request is sent again.
-                    If dblData20 - mIntDatanosta = 0 And lngIPMode - mIntDatanosta = 0 Then
-                        lngIPMode = lngIPMode - mLngDatanoF * 16
-                        If lngIPMode < 15 Then
-                            lngIPMode = lngIPMode + 1
-                        ElseIf lngIPMode >= 15 Then
+                    If dblDatano - mIntDatanosta = 0 And dblTXDatano - mIntDatanosta = 0 Then
+                        dblTXDatano = dblTXDatano - mLngDatanoF * 16
+                        If dblTXDatano < 15 Then
+                            dblTXDatano = dblTXDatano + 1
+                        ElseIf dblTXDatano >= 15 Then
                             ' The sequence runs 1 to 15 and wraps from 15 back to 1, never to 0.
-                            lngIPMode = 1
+                            dblTXDatano = 1
                         End If
-                        mStrTXDatano = Hex(lngIPMode)
-                        mStrToolID = strAA
-                        mDblSetTorque = dblData2
-                        mDblAllowed = dblData3
-                        mDblSetAngle = dblData4
-                        mDblAngleAllowed = dblData5
-                        mStrOption = strAE
-                        mDblRunmin = dblData13
-                        mDblRunmax = dblData14
-                        mDblRunstart = intomax
-                        mLngBatchsize = lngStarP
+                        mStrTXDatano = Hex(dblTXDatano)
+                        mStrToolID = strToolID
+                        mDblSetTorque = dblSetTorque
+                        mDblAllowed = dblAllowed
+                        mDblSetAngle = dblSetAngle
+                        mDblAngleAllowed = dblAngleAllowed
+                        mStrOption = strOption
+                        mDblRunmin = dblRunmin
+                        mDblRunmax = dblRunmax
+                        mDblRunstart = lngRunstart
+                        mLngBatchsize = lngValue
                         txtStatus.AppendText("..")
                         L_IDTXD()   'RE-TXD ID No,Send Set Tcounsk 
                         Exit Sub
-                    ElseIf dblData20 - mIntDatanosta = 0 And lngIPMode - mIntDatanosta <> 0 Then
+                    ElseIf dblDatano - mIntDatanosta = 0 And dblTXDatano - mIntDatanosta <> 0 Then
                         mLngTXTime = mLngTXTime + 1
                         If mLngTXTime >= 4 Then
                             txtStatus.AppendText("..")
                             L_IDTXD()
                             Exit Sub
                         End If
-                    ElseIf (dblData20 - mIntDatanosta = 1 And lngIPMode - mIntDatanosta <> 1) Or (dblData20 - mIntDatanosta = -14 And lngIPMode - mIntDatanosta <> -14) Then
+                    ElseIf (dblDatano - mIntDatanosta = 1 And dblTXDatano - mIntDatanosta <> 1) Or (dblDatano - mIntDatanosta = -14 And dblTXDatano - mIntDatanosta <> -14) Then
                         mLngTXTime = mLngTXTime + 1
                         If mLngTXTime >= 4 Then
                             txtStatus.AppendText("..")
                             L_IDTXD()
                             Exit Sub
                         End If
-                    ElseIf (dblData20 - mIntDatanosta = 1 And lngIPMode - mIntDatanosta = 1) Or (dblData20 - mIntDatanosta = -14 And lngIPMode - mIntDatanosta = -14) Then
+                    ElseIf (dblDatano - mIntDatanosta = 1 And dblTXDatano - mIntDatanosta = 1) Or (dblDatano - mIntDatanosta = -14 And dblTXDatano - mIntDatanosta = -14) Then
                         txtStatus.AppendText("...")
                         '-------------------------------------------------------------------------------
                         ' END read data process
                         '-------------------------------------------------------------------------------
                         txtToolID.Text = mStrToolID    'ID No.
-                        mDblTfactor = dblData10    'TF factor
-                        mDblRfactor = dblData15    'RF factor
-                        mDblIfactor = dblData12    'IF factor
-                        mDblGear = X1      'gear
-                        mDblGfactor = dblData6    'GF factor
-                        mDblAfactor = dblData7    'AF factor
-                        mDblCfactor = dblData8    'CF factor
-                        mDblJfactor = dblData11    'JF factor
-                        mDblDfactor = dblData16    'DF factor
+                        mDblTfactor = dblTfactor    'TF factor
+                        mDblRfactor = dblRfactor    'RF factor
+                        mDblIfactor = dblIfactor    'IF factor
+                        mDblGear = dblGear      'gear
+                        mDblGfactor = dblGfactor    'GF factor
+                        mDblAfactor = dblAfactor    'AF factor
+                        mDblCfactor = dblCfactor    'CF factor
+                        mDblJfactor = dblJfactor    'JF factor
+                        mDblDfactor = dblDfactor    'DF factor
                         txtTfactor.Text = Format(mDblTfactor, "0")
                         txtRfactor.Text = Format(mDblRfactor, "0.0")
                         txtIfactor.Text = Format(mDblIfactor, "0")
@@ -730,30 +730,30 @@ Partial Public Class frmSetting
                         ' test mode in the lower two. Example: "6" gives 0.3 s with remainder 2,
                         ' Torque judge/Angle judge. Values 8 to 15 both give 0.4 s.
                         strDB = Mid(mStrOption, 3, 1) 'Testsel+Sftstart setting
-                        lngStarP = Val("&H" & strDB)
-                        If lngStarP < 4 Then
+                        lngValue = Val("&H" & strDB)
+                        If lngValue < 4 Then
                             mStrSftstart = "0.2sec"
                             cboSftstart.Text = "0.2sec"
-                        ElseIf lngStarP < 8 Then
+                        ElseIf lngValue < 8 Then
                             mStrSftstart = "0.3sec"
                             cboSftstart.Text = "0.3sec"
-                            lngStarP = lngStarP - 4
-                        ElseIf lngStarP < 12 Then
+                            lngValue = lngValue - 4
+                        ElseIf lngValue < 12 Then
                             mStrSftstart = "0.4sec"
                             cboSftstart.Text = "0.4sec"
-                            lngStarP = lngStarP - 8
-                        ElseIf lngStarP < 16 Then
+                            lngValue = lngValue - 8
+                        ElseIf lngValue < 16 Then
                             mStrSftstart = "0.4sec"
                             cboSftstart.Text = "0.4sec"
-                            lngStarP = lngStarP - 12
+                            lngValue = lngValue - 12
                         End If
-                        If lngStarP = 0 Then
+                        If lngValue = 0 Then
                             mStrTestsel = "Torque judge/Angle monitor"
-                        ElseIf lngStarP = 1 Then
+                        ElseIf lngValue = 1 Then
                             mStrTestsel = "Torque monitor/Angle judge"
-                        ElseIf lngStarP = 2 Then
+                        ElseIf lngValue = 2 Then
                             mStrTestsel = "Torque judge/Angle judge"
-                        ElseIf lngStarP = 3 Then
+                        ElseIf lngValue = 3 Then
                             mStrTestsel = "Torque monitor/Angle monitor"
                         End If
                         cboTestsel.Enabled = True
@@ -761,52 +761,52 @@ Partial Public Class frmSetting
                         ' Fourth option digit bits: 8 PC connect, 4 brake, 2 tool lock, 1 AUX.
                         ' After the subtractions the remainder is always 0 or 1.
                         strDB = Mid(mStrOption, 4, 1)   'option setting
-                        lngStarP = Val("&H" & strDB)
-                        If lngStarP >= 8 Then
+                        lngValue = Val("&H" & strDB)
+                        If lngValue >= 8 Then
                             chkPCconnect.Checked = True
-                            lngStarP = lngStarP - 8
-                        ElseIf lngStarP < 8 Then
+                            lngValue = lngValue - 8
+                        ElseIf lngValue < 8 Then
                             chkPCconnect.Checked = False
                         End If
-                        If lngStarP >= 4 Then
+                        If lngValue >= 4 Then
                             chkBrake.Checked = True
-                            lngStarP = lngStarP - 4
-                        ElseIf lngStarP < 4 Then
+                            lngValue = lngValue - 4
+                        ElseIf lngValue < 4 Then
                             chkBrake.Checked = False
                         End If
-                        If lngStarP >= 2 Then
+                        If lngValue >= 2 Then
                             chkToollock.Checked = True
-                            lngStarP = lngStarP - 2
-                        ElseIf lngStarP < 2 Then
+                            lngValue = lngValue - 2
+                        ElseIf lngValue < 2 Then
                             chkToollock.Checked = False
                         End If
-                        If lngStarP = 1 Then
+                        If lngValue = 1 Then
                             chkAUX.Checked = True
-                        ElseIf lngStarP = 0 Then
+                        ElseIf lngValue = 0 Then
                             chkAUX.Checked = False
                         End If
                         ' Second option digit: bits 8 and 4 are stepped over, 2 is batch count,
                         ' and 1 is rundown, which also enables the run group.
                         strDB = Mid(mStrOption, 2, 1)   'option setting
-                        lngStarP = Val("&H" & strDB)
-                        If lngStarP >= 8 Then
-                            lngStarP = lngStarP - 8
-                        ElseIf lngStarP < 8 Then
+                        lngValue = Val("&H" & strDB)
+                        If lngValue >= 8 Then
+                            lngValue = lngValue - 8
+                        ElseIf lngValue < 8 Then
                         End If
-                        If lngStarP >= 4 Then
-                            lngStarP = lngStarP - 4
-                        ElseIf lngStarP < 4 Then
+                        If lngValue >= 4 Then
+                            lngValue = lngValue - 4
+                        ElseIf lngValue < 4 Then
                         End If
-                        If lngStarP >= 2 Then
+                        If lngValue >= 2 Then
                             chkBatchCount.Checked = True
-                            lngStarP = lngStarP - 2
-                        ElseIf lngStarP < 2 Then
+                            lngValue = lngValue - 2
+                        ElseIf lngValue < 2 Then
                             chkBatchCount.Checked = False
                         End If
-                        If lngStarP = 1 Then
+                        If lngValue = 1 Then
                             chkRundown.Checked = True
                             GrpRun.Enabled = True
-                        ElseIf lngStarP = 0 Then
+                        ElseIf lngValue = 0 Then
                             chkRundown.Checked = False
                             GrpRun.Enabled = False
                         End If
@@ -819,14 +819,14 @@ Partial Public Class frmSetting
                             ' whole numbers above. Example: 1000 / 38.7 = 25.839, which becomes
                             ' 25.8 and is shown as "25.80".
                             If mDblRunmin < 10 Then
-                                lngStarP = Fix(mDblRunmin * 100)
-                                mDblRunmin = lngStarP / 100
+                                lngValue = Fix(mDblRunmin * 100)
+                                mDblRunmin = lngValue / 100
                             ElseIf mDblRunmin < 100 Then
-                                lngStarP = Fix(mDblRunmin * 10)
-                                mDblRunmin = lngStarP / 10
+                                lngValue = Fix(mDblRunmin * 10)
+                                mDblRunmin = lngValue / 10
                             ElseIf mDblRunmin >= 100 Then
-                                lngStarP = Fix(mDblRunmin)
-                                mDblRunmin = lngStarP
+                                lngValue = Fix(mDblRunmin)
+                                mDblRunmin = lngValue
                             End If
                             txtRunmin.Text = Format(mDblRunmin, "0.00")
                             ' A "." at position 4 means three whole digits, so "150.00" is cut to
@@ -836,14 +836,14 @@ Partial Public Class frmSetting
                             End If
                             mDblRunmax = mDblRunmax / mDblGear
                             If mDblRunmax < 10 Then
-                                lngStarP = Fix(mDblRunmax * 100)
-                                mDblRunmax = lngStarP / 100
+                                lngValue = Fix(mDblRunmax * 100)
+                                mDblRunmax = lngValue / 100
                             ElseIf mDblRunmax < 100 Then
-                                lngStarP = Fix(mDblRunmax * 10)
-                                mDblRunmax = lngStarP / 10
+                                lngValue = Fix(mDblRunmax * 10)
+                                mDblRunmax = lngValue / 10
                             ElseIf mDblRunmax >= 100 Then
-                                lngStarP = Fix(mDblRunmax)
-                                mDblRunmax = lngStarP
+                                lngValue = Fix(mDblRunmax)
+                                mDblRunmax = lngValue
                             End If
                             txtRunmax.Text = Format(mDblRunmax, "0.00")
                             If InStr(1, txtRunmax.Text, ".") = 4 Then
@@ -930,25 +930,25 @@ Partial Public Class frmSetting
                         Exit Sub
                     End If
                 ElseIf mLngDatanoF = 1 Or mLngDatanoF = 2 Then
-                    lngIPMode = Val("&H" & mStrTXDatano) + mLngDatanoF * 16
+                    dblTXDatano = Val("&H" & mStrTXDatano) + mLngDatanoF * 16
                     ' Modes 1, 2, 5 and 8 check the data number directly against mode × 16 +
                     ' sequence. Each matching acknowledgement advances the sequence and calls the
                     ' same sender again.
-                    If dblData20 = lngIPMode Then
-                        lngIPMode = lngIPMode - mLngDatanoF * 16
-                        If lngIPMode < 15 Then
-                            lngIPMode = lngIPMode + 1
-                        ElseIf lngIPMode >= 15 Then
-                            lngIPMode = 1
+                    If dblDatano = dblTXDatano Then
+                        dblTXDatano = dblTXDatano - mLngDatanoF * 16
+                        If dblTXDatano < 15 Then
+                            dblTXDatano = dblTXDatano + 1
+                        ElseIf dblTXDatano >= 15 Then
+                            dblTXDatano = 1
                         End If
-                        mStrTXDatano = Hex(lngIPMode)
+                        mStrTXDatano = Hex(dblTXDatano)
                         txtStatus.AppendText("..")
                         If mLngDatanoF = 1 Then
                             L_CHANGETXD()
                         ElseIf mLngDatanoF = 2 Then
                             L_CHANGEfactor()
                         End If
-                    ElseIf dblData20 <> lngIPMode Then
+                    ElseIf dblDatano <> dblTXDatano Then
                         mLngTXTime = mLngTXTime + 1
                         If mLngTXTime >= 4 Then
                             txtStatus.AppendText("..")
@@ -961,37 +961,37 @@ Partial Public Class frmSetting
                         End If
                     End If
                 ElseIf mLngDatanoF = 4 Then
-                    lngIPMode = Val("&H" & mStrTXDatano) + mLngDatanoF * 16
+                    dblTXDatano = Val("&H" & mStrTXDatano) + mLngDatanoF * 16
                     ' Mode 4 finishes on the first reply whose data number equals mIntDatanosta. A
                     ' mismatch falls through until the tick limit.
-                    If dblData20 - mIntDatanosta = 0 And lngIPMode - mIntDatanosta = 0 Then
-                        lngIPMode = lngIPMode - mLngDatanoF * 16
-                        If lngIPMode < 15 Then
-                            lngIPMode = lngIPMode + 1
-                        ElseIf lngIPMode >= 15 Then
-                            lngIPMode = 1
+                    If dblDatano - mIntDatanosta = 0 And dblTXDatano - mIntDatanosta = 0 Then
+                        dblTXDatano = dblTXDatano - mLngDatanoF * 16
+                        If dblTXDatano < 15 Then
+                            dblTXDatano = dblTXDatano + 1
+                        ElseIf dblTXDatano >= 15 Then
+                            dblTXDatano = 1
                         End If
-                        mStrTXDatano = Hex(lngIPMode)
-                        mStrReOption = strBB
-                        mDblReBatch = dblData18     'Receiver batch size
+                        mStrTXDatano = Hex(dblTXDatano)
+                        mStrReOption = strReOption
+                        mDblReBatch = dblReBatchsize     'Receiver batch size
                         ' A missing V field defaults to "00", clearing both receiver check boxes.
                         If mStrReOption = "" Then
                             mStrReOption = "00"
                         End If
                         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
                         strDB = Mid(mStrReOption, 2, 1)   'option setting
-                        lngStarP = Val("&H" & strDB)
+                        lngValue = Val("&H" & strDB)
                         ' Second receiver option digit: bit 2 is receiver batch, bit 1 is receiver
                         ' enable.
-                        If lngStarP >= 2 Then   'batchccount setting
+                        If lngValue >= 2 Then   'batchccount setting
                             chkReBatch.Checked = True
-                            lngStarP = lngStarP - 2
-                        ElseIf lngStarP < 2 Then
+                            lngValue = lngValue - 2
+                        ElseIf lngValue < 2 Then
                             chkReBatch.Checked = False
                         End If
-                        If lngStarP = 1 Then  'receiver setting
+                        If lngValue = 1 Then  'receiver setting
                             chkReceiver.Checked = True
-                        ElseIf lngStarP = 0 Then
+                        ElseIf lngValue = 0 Then
                             chkReceiver.Checked = False
                         End If
                         txtReBatchsize.Text = Format(mDblReBatch, "0")
@@ -1021,7 +1021,7 @@ Partial Public Class frmSetting
                         '---------------------------------------------------------------------------
                         L_BTMRXD()
                         Exit Sub
-                    ElseIf dblData20 - mIntDatanosta = 0 And lngIPMode - mIntDatanosta <> 0 Then
+                    ElseIf dblDatano - mIntDatanosta = 0 And dblTXDatano - mIntDatanosta <> 0 Then
                         mLngTXTime = mLngTXTime + 1
                         If mLngTXTime >= 4 Then
                             txtStatus.AppendText("..")
@@ -1030,18 +1030,18 @@ Partial Public Class frmSetting
                         End If
                     End If ''''''''''''''''''''''''''''''''''''''''''''''''''''''
                 ElseIf mLngDatanoF = 5 Then
-                    lngIPMode = Val("&H" & mStrTXDatano) + mLngDatanoF * 16
-                    If dblData20 = lngIPMode Then
-                        lngIPMode = lngIPMode - mLngDatanoF * 16
-                        If lngIPMode < 15 Then
-                            lngIPMode = lngIPMode + 1
-                        ElseIf lngIPMode >= 15 Then
-                            lngIPMode = 1
+                    dblTXDatano = Val("&H" & mStrTXDatano) + mLngDatanoF * 16
+                    If dblDatano = dblTXDatano Then
+                        dblTXDatano = dblTXDatano - mLngDatanoF * 16
+                        If dblTXDatano < 15 Then
+                            dblTXDatano = dblTXDatano + 1
+                        ElseIf dblTXDatano >= 15 Then
+                            dblTXDatano = 1
                         End If
-                        mStrTXDatano = Hex(lngIPMode)
+                        mStrTXDatano = Hex(dblTXDatano)
                         txtStatus.AppendText("..")
                         L_CHANGERETXD()
-                    ElseIf dblData20 <> lngIPMode Then
+                    ElseIf dblDatano <> dblTXDatano Then
                         mLngTXTime = mLngTXTime + 1
                         If mLngTXTime >= 4 Then
                             txtStatus.AppendText("..")
@@ -1050,27 +1050,27 @@ Partial Public Class frmSetting
                         End If
                     End If
                 ElseIf mLngDatanoF = 6 Then
-                    lngIPMode = Val("&H" & mStrTXDatano) + mLngDatanoF * 16
+                    dblTXDatano = Val("&H" & mStrTXDatano) + mLngDatanoF * 16
                     '**********************************************************************
-                    If dblData20 - lngIPMode = 0 Then
-                        lngIPMode = lngIPMode - mLngDatanoF * 16
-                        If lngIPMode < 15 Then
-                            lngIPMode = lngIPMode + 1
-                        ElseIf lngIPMode >= 15 Then
-                            lngIPMode = 1
+                    If dblDatano - dblTXDatano = 0 Then
+                        dblTXDatano = dblTXDatano - mLngDatanoF * 16
+                        If dblTXDatano < 15 Then
+                            dblTXDatano = dblTXDatano + 1
+                        ElseIf dblTXDatano >= 15 Then
+                            dblTXDatano = 1
                         End If
-                        mStrTXDatano = Hex(lngIPMode)
+                        mStrTXDatano = Hex(dblTXDatano)
                         'Bluetooth
-                        If Val(strAN) = 0 Then
+                        If Val(strTfactor) = 0 Then
                             ' Dots are printed only on every fourth sequence value.
-                            If lngIPMode = 0 Or lngIPMode = 4 Or lngIPMode = 8 Or lngIPMode = 12 Then
+                            If dblTXDatano = 0 Or dblTXDatano = 4 Or dblTXDatano = 8 Or dblTXDatano = 12 Then
                                 txtStatus.AppendText("..")
                             End If
                             L_ToolconnectTXD()
                             Exit Sub
-                        ElseIf Val(strAN) = 1 Then
+                        ElseIf Val(strTfactor) = 1 Then
                             txtStatus.AppendText(vbCrLf & mStrSearchingBluetooth & vbCrLf & mStrBluetoothConnectionSuccess)
-                        ElseIf Val(strAN) = 2 Then
+                        ElseIf Val(strTfactor) = 2 Then
                             txtStatus.AppendText(vbCrLf & mStrSearchingBluetooth & vbCrLf & mStrBluetoothConnectionFailure)
                         End If
                         butRetxd.BackColor = Color.Transparent
@@ -1082,7 +1082,7 @@ Partial Public Class frmSetting
                         tmrRXD.Enabled = False
                         Me.Cursor = Cursors.Default
                         Exit Sub
-                    ElseIf dblData20 - lngIPMode <> 0 Then
+                    ElseIf dblDatano - dblTXDatano <> 0 Then
                         mLngTXTime = mLngTXTime + 1
                         If mLngTXTime >= 4 Then
                             txtStatus.AppendText("..")
@@ -1092,27 +1092,27 @@ Partial Public Class frmSetting
                     End If
                     ''****************************************************************************
                 ElseIf mLngDatanoF = 7 Then
-                    lngIPMode = Val("&H" & mStrTXDatano) + mLngDatanoF * 16
-                    If dblData20 - mIntDatanosta = 0 And lngIPMode - mIntDatanosta = 0 Then
-                        lngIPMode = lngIPMode - mLngDatanoF * 16
-                        If lngIPMode < 15 Then
-                            lngIPMode = lngIPMode + 1
-                        ElseIf lngIPMode >= 15 Then
-                            lngIPMode = 1
+                    dblTXDatano = Val("&H" & mStrTXDatano) + mLngDatanoF * 16
+                    If dblDatano - mIntDatanosta = 0 And dblTXDatano - mIntDatanosta = 0 Then
+                        dblTXDatano = dblTXDatano - mLngDatanoF * 16
+                        If dblTXDatano < 15 Then
+                            dblTXDatano = dblTXDatano + 1
+                        ElseIf dblTXDatano >= 15 Then
+                            dblTXDatano = 1
                         End If
-                        mStrTXDatano = Hex(lngIPMode)
+                        mStrTXDatano = Hex(dblTXDatano)
                         ' A missing Z field defaults to "00". Its second digit 1 sets PLC batch, 0
                         ' clears it, and any other value leaves the box unchanged.
-                        S_BTOption = strAR           'option 
+                        S_BTOption = strBTOption           'option 
                         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
                         If S_BTOption = "" Then
                             S_BTOption = "00"
                         End If
                         strDB = Mid(S_BTOption, 2, 1)
-                        lngStarP = Val("&H" & strDB)
-                        If lngStarP = 1 Then   'plc batch count setting
+                        lngValue = Val("&H" & strDB)
+                        If lngValue = 1 Then   'plc batch count setting
                             chkPLCBatch.Checked = True
-                        ElseIf lngStarP = 0 Then
+                        ElseIf lngValue = 0 Then
                             chkPLCBatch.Checked = False
                         End If
 
@@ -1129,7 +1129,7 @@ Partial Public Class frmSetting
                         txtStatus.AppendText(vbCrLf & mStrTransmitterSettingLoaded)
                         '---------------------------------------------------------------------------
                         Exit Sub
-                    ElseIf dblData20 - mIntDatanosta = 0 And lngIPMode - mIntDatanosta <> 0 Then
+                    ElseIf dblDatano - mIntDatanosta = 0 And dblTXDatano - mIntDatanosta <> 0 Then
                         mLngTXTime = mLngTXTime + 1
                         If mLngTXTime >= 4 Then
                             txtStatus.AppendText("..")
@@ -1138,18 +1138,18 @@ Partial Public Class frmSetting
                         End If
                     End If ''''''''''''''''''''''''''''''''''''''''''''''''''''''
                 ElseIf mLngDatanoF = 8 Then
-                    lngIPMode = Val("&H" & mStrTXDatano) + mLngDatanoF * 16
-                    If dblData20 = lngIPMode Then
-                        lngIPMode = lngIPMode - mLngDatanoF * 16
-                        If lngIPMode < 15 Then
-                            lngIPMode = lngIPMode + 1
-                        ElseIf lngIPMode >= 15 Then
-                            lngIPMode = 1
+                    dblTXDatano = Val("&H" & mStrTXDatano) + mLngDatanoF * 16
+                    If dblDatano = dblTXDatano Then
+                        dblTXDatano = dblTXDatano - mLngDatanoF * 16
+                        If dblTXDatano < 15 Then
+                            dblTXDatano = dblTXDatano + 1
+                        ElseIf dblTXDatano >= 15 Then
+                            dblTXDatano = 1
                         End If
-                        mStrTXDatano = Hex(lngIPMode)
+                        mStrTXDatano = Hex(dblTXDatano)
                         txtStatus.AppendText("..")
                         L_CHANGEBTMTXD()
-                    ElseIf dblData20 <> lngIPMode Then
+                    ElseIf dblDatano <> dblTXDatano Then
                         mLngTXTime = mLngTXTime + 1
                         If mLngTXTime >= 4 Then
                             txtStatus.AppendText("..")
