@@ -18,8 +18,8 @@ Partial Public Class frmSetting
 		
 		Dim mIntTEMP As Double
 		Dim mIntTEMP2 As Long
-		Dim mStrTEMPx As String
-		Dim mIntTEMPx As Double
+		Dim strSum As String
+		Dim dblSum As Double
 		Dim mStrF007 As String
 		Dim mStrF024 As String
 		Dim mStrF002 As String
@@ -29,7 +29,6 @@ Partial Public Class frmSetting
 		Dim mStrF006 As String
 		Dim mStrF068 As String
 		Dim mStrF069 As String
-		Dim mStrF070 As String
 		
 		Dim mIntValueTemp As Double
 		
@@ -43,7 +42,6 @@ Partial Public Class frmSetting
 		Dim mValueF006 As Double
 		Dim mValueF068 As Double
 		Dim mValueF069 As Double
-		Dim mValueF070 As Double
 		
 		
 		mIntValueTemp = Val("&H" & mStrTXDatano)
@@ -82,25 +80,25 @@ Partial Public Class frmSetting
 				End If
 				
 				
-				mIntTEMPx = mValueF007
+				dblSum = mValueF007
 				mIntValueTemp = Val("&H" & mStrTXDatano)
 				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
 				' The checksum byte is the two's complement of the data value plus the sequence
 				' number, so their sum is 0 modulo 256. For example, value 100 and sequence 3 give
 				' -103, whose low byte is 99 hex (153), and 100 + 3 + 153 = 256.
-				mIntTEMPx = -1 * (mIntTEMPx + mIntValueTemp)
+				dblSum = -1 * (dblSum + mIntValueTemp)
 				
-				mStrTEMPx = Hex(mIntTEMPx)
-				mIntTEMP2 = Len(mStrTEMPx)
+				strSum = Hex(dblSum)
+				mIntTEMP2 = Len(strSum)
 				' Hex of a negative number yields the full two's complement digits, so only the
 				' last two are kept as the checksum byte.
 				If mIntTEMP2 >= 2 Then
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, 2)
+					strSum = Microsoft.VisualBasic.Right(strSum, 2)
 				ElseIf mIntTEMP2 < 2 Then 
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, mIntTEMP2)
+					strSum = Microsoft.VisualBasic.Right(strSum, mIntTEMP2)
 				End If
 				
-				mStrTXSUM = mStrTEMPx
+				mStrTXSUM = strSum
 				mLngTXTime = 0
 				mStrTXD = "L2" & mStrTXDatano & "$?" & mStrF007 & "$S" & mStrTXSUM & "$%"
 				
@@ -160,20 +158,20 @@ Partial Public Class frmSetting
 				End If
 				
 				
-				mIntTEMPx = mValueF024
+				dblSum = mValueF024
 				mIntValueTemp = Val("&H" & mStrTXDatano)
 				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				mIntTEMPx = -1 * (mIntTEMPx + mIntValueTemp)
+				dblSum = -1 * (dblSum + mIntValueTemp)
 				
-				mStrTEMPx = Hex(mIntTEMPx)
-				mIntTEMP2 = Len(mStrTEMPx)
+				strSum = Hex(dblSum)
+				mIntTEMP2 = Len(strSum)
 				If mIntTEMP2 >= 2 Then
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, 2)
+					strSum = Microsoft.VisualBasic.Right(strSum, 2)
 				ElseIf mIntTEMP2 < 2 Then 
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, mIntTEMP2)
+					strSum = Microsoft.VisualBasic.Right(strSum, mIntTEMP2)
 				End If
 				
-				mStrTXSUM = mStrTEMPx
+				mStrTXSUM = strSum
 				mLngTXTime = 0
 				mStrTXD = "L2" & mStrTXDatano & "$G" & mStrF024 & "$S" & mStrTXSUM & "$%"
 				
@@ -240,20 +238,20 @@ Partial Public Class frmSetting
 					mStrF002 = mStrF002
 				End If
 				
-				mIntTEMPx = mValueF002
+				dblSum = mValueF002
 				mIntValueTemp = Val("&H" & mStrTXDatano)
 				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				mIntTEMPx = -1 * (mIntTEMPx + mIntValueTemp)
+				dblSum = -1 * (dblSum + mIntValueTemp)
 				
-				mStrTEMPx = Hex(mIntTEMPx)
-				mIntTEMP2 = Len(mStrTEMPx)
+				strSum = Hex(dblSum)
+				mIntTEMP2 = Len(strSum)
 				If mIntTEMP2 >= 2 Then
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, 2)
+					strSum = Microsoft.VisualBasic.Right(strSum, 2)
 				ElseIf mIntTEMP2 < 2 Then 
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, mIntTEMP2)
+					strSum = Microsoft.VisualBasic.Right(strSum, mIntTEMP2)
 				End If
 				
-				mStrTXSUM = mStrTEMPx
+				mStrTXSUM = strSum
 				mLngTXTime = 0
 				mStrTXD = "L2" & mStrTXDatano & "$H" & mStrF002 & "$S" & mStrTXSUM & "$%"
 				
@@ -303,20 +301,20 @@ Partial Public Class frmSetting
 					mStrF003 = mStrF003
 				End If
 				
-				mIntTEMPx = mValueF003
+				dblSum = mValueF003
 				mIntValueTemp = Val("&H" & mStrTXDatano)
 				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				mIntTEMPx = -1 * (mIntTEMPx + mIntValueTemp)
+				dblSum = -1 * (dblSum + mIntValueTemp)
 				
-				mStrTEMPx = Hex(mIntTEMPx)
-				mIntTEMP2 = Len(mStrTEMPx)
+				strSum = Hex(dblSum)
+				mIntTEMP2 = Len(strSum)
 				If mIntTEMP2 >= 2 Then
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, 2)
+					strSum = Microsoft.VisualBasic.Right(strSum, 2)
 				ElseIf mIntTEMP2 < 2 Then 
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, mIntTEMP2)
+					strSum = Microsoft.VisualBasic.Right(strSum, mIntTEMP2)
 				End If
 				
-				mStrTXSUM = mStrTEMPx
+				mStrTXSUM = strSum
 				mLngTXTime = 0
 				mStrTXD = "L2" & mStrTXDatano & "$I" & mStrF003 & "$S" & mStrTXSUM & "$%"
 				
@@ -366,20 +364,20 @@ Partial Public Class frmSetting
 					mStrF004 = mStrF004
 				End If
 				
-				mIntTEMPx = mValueF004
+				dblSum = mValueF004
 				mIntValueTemp = Val("&H" & mStrTXDatano)
 				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				mIntTEMPx = -1 * (mIntTEMPx + mIntValueTemp)
+				dblSum = -1 * (dblSum + mIntValueTemp)
 				
-				mStrTEMPx = Hex(mIntTEMPx)
-				mIntTEMP2 = Len(mStrTEMPx)
+				strSum = Hex(dblSum)
+				mIntTEMP2 = Len(strSum)
 				If mIntTEMP2 >= 2 Then
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, 2)
+					strSum = Microsoft.VisualBasic.Right(strSum, 2)
 				ElseIf mIntTEMP2 < 2 Then 
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, mIntTEMP2)
+					strSum = Microsoft.VisualBasic.Right(strSum, mIntTEMP2)
 				End If
 				
-				mStrTXSUM = mStrTEMPx
+				mStrTXSUM = strSum
 				mLngTXTime = 0
 				mStrTXD = "L2" & mStrTXDatano & "$K" & mStrF004 & "$S" & mStrTXSUM & "$%"
 				
@@ -429,20 +427,20 @@ Partial Public Class frmSetting
 					mStrF005 = mStrF005
 				End If
 				
-				mIntTEMPx = mValueF005
+				dblSum = mValueF005
 				mIntValueTemp = Val("&H" & mStrTXDatano)
 				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				mIntTEMPx = -1 * (mIntTEMPx + mIntValueTemp)
+				dblSum = -1 * (dblSum + mIntValueTemp)
 				
-				mStrTEMPx = Hex(mIntTEMPx)
-				mIntTEMP2 = Len(mStrTEMPx)
+				strSum = Hex(dblSum)
+				mIntTEMP2 = Len(strSum)
 				If mIntTEMP2 >= 2 Then
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, 2)
+					strSum = Microsoft.VisualBasic.Right(strSum, 2)
 				ElseIf mIntTEMP2 < 2 Then 
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, mIntTEMP2)
+					strSum = Microsoft.VisualBasic.Right(strSum, mIntTEMP2)
 				End If
 				
-				mStrTXSUM = mStrTEMPx
+				mStrTXSUM = strSum
 				mLngTXTime = 0
 				mStrTXD = "L2" & mStrTXDatano & "$P" & mStrF005 & "$S" & mStrTXSUM & "$%"
 				
@@ -506,20 +504,20 @@ Partial Public Class frmSetting
 					mStrF006 = mStrF006
 				End If
 				
-				mIntTEMPx = mValueF006
+				dblSum = mValueF006
 				mIntValueTemp = Val("&H" & mStrTXDatano)
 				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				mIntTEMPx = -1 * (mIntTEMPx + mIntValueTemp)
+				dblSum = -1 * (dblSum + mIntValueTemp)
 				
-				mStrTEMPx = Hex(mIntTEMPx)
-				mIntTEMP2 = Len(mStrTEMPx)
+				strSum = Hex(dblSum)
+				mIntTEMP2 = Len(strSum)
 				If mIntTEMP2 >= 2 Then
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, 2)
+					strSum = Microsoft.VisualBasic.Right(strSum, 2)
 				ElseIf mIntTEMP2 < 2 Then 
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, mIntTEMP2)
+					strSum = Microsoft.VisualBasic.Right(strSum, mIntTEMP2)
 				End If
 				
-				mStrTXSUM = mStrTEMPx
+				mStrTXSUM = strSum
 				mLngTXTime = 0
 				mStrTXD = "L2" & mStrTXDatano & "$M" & mStrF006 & "$S" & mStrTXSUM & "$%"
 				
@@ -565,20 +563,20 @@ Partial Public Class frmSetting
 					mStrF069 = mStrF069
 				End If
 				
-				mIntTEMPx = mValueF069
+				dblSum = mValueF069
 				mIntValueTemp = Val("&H" & mStrTXDatano)
 				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				mIntTEMPx = -1 * (mIntTEMPx + mIntValueTemp)
+				dblSum = -1 * (dblSum + mIntValueTemp)
 				
-				mStrTEMPx = Hex(mIntTEMPx)
-				mIntTEMP2 = Len(mStrTEMPx)
+				strSum = Hex(dblSum)
+				mIntTEMP2 = Len(strSum)
 				If mIntTEMP2 >= 2 Then
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, 2)
+					strSum = Microsoft.VisualBasic.Right(strSum, 2)
 				ElseIf mIntTEMP2 < 2 Then 
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, mIntTEMP2)
+					strSum = Microsoft.VisualBasic.Right(strSum, mIntTEMP2)
 				End If
 				
-				mStrTXSUM = mStrTEMPx
+				mStrTXSUM = strSum
 				mLngTXTime = 0
 				mStrTXD = "L2" & mStrTXDatano & "$J" & mStrF069 & "$S" & mStrTXSUM & "$%"
 				
@@ -627,20 +625,20 @@ Partial Public Class frmSetting
 					mStrF068 = mStrF068
 				End If
 				
-				mIntTEMPx = mValueF068
+				dblSum = mValueF068
 				mIntValueTemp = Val("&H" & mStrTXDatano)
 				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				mIntTEMPx = -1 * (mIntTEMPx + mIntValueTemp)
+				dblSum = -1 * (dblSum + mIntValueTemp)
 				
-				mStrTEMPx = Hex(mIntTEMPx)
-				mIntTEMP2 = Len(mStrTEMPx)
+				strSum = Hex(dblSum)
+				mIntTEMP2 = Len(strSum)
 				If mIntTEMP2 >= 2 Then
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, 2)
+					strSum = Microsoft.VisualBasic.Right(strSum, 2)
 				ElseIf mIntTEMP2 < 2 Then 
-					mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, mIntTEMP2)
+					strSum = Microsoft.VisualBasic.Right(strSum, mIntTEMP2)
 				End If
 				
-				mStrTXSUM = mStrTEMPx
+				mStrTXSUM = strSum
 				mLngTXTime = 0
 				mStrTXD = "L2" & mStrTXDatano & "$N" & mStrF068 & "$S" & mStrTXSUM & "$%"
 				
@@ -669,18 +667,18 @@ Partial Public Class frmSetting
 			
 			' This step carries no data field; a fixed 64 takes the data value's place in the
 			' checksum.
-			mIntTEMPx = 64
-			mIntTEMPx = -1 * (mIntTEMPx + mIntValueTemp)
+			dblSum = 64
+			dblSum = -1 * (dblSum + mIntValueTemp)
 			
-			mStrTEMPx = Hex(mIntTEMPx)
-			mIntTEMP2 = Len(mStrTEMPx)
+			strSum = Hex(dblSum)
+			mIntTEMP2 = Len(strSum)
 			If mIntTEMP2 >= 2 Then
-				mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, 2)
+				strSum = Microsoft.VisualBasic.Right(strSum, 2)
 			ElseIf mIntTEMP2 < 2 Then 
-				mStrTEMPx = Microsoft.VisualBasic.Right(mStrTEMPx, mIntTEMP2)
+				strSum = Microsoft.VisualBasic.Right(strSum, mIntTEMP2)
 			End If
 			
-			mStrTXSUM = mStrTEMPx
+			mStrTXSUM = strSum
 			mLngTXTime = 0
 			mStrTXD = "L2" & mStrTXDatano & "$@" & "S" & mStrTXSUM & "$%"
 			

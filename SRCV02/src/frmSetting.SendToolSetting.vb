@@ -43,8 +43,6 @@ Partial Public Class frmSetting
                     ' at the first non-hex character, so only the leading hex part counts, and
                     ' empty text counts as 0.
                     TempLng3 = Val("&H" + txtToolID.Text)
-                    Dim P As String
-                    P = txtToolID.Text
                     Dim TempLng2 As Double
                     TempLng2 = TempLng3
                     Datano = Val("&H" + mStrTXDatano)
@@ -69,7 +67,7 @@ Partial Public Class frmSetting
                     ' The frame is L1, the sequence digit, $, a field letter with its data, $S
                     ' with the checksum, then $%. The checksum covers Datano including mLngDatanoF
                     ' * 16, though only the low digit goes into the frame.
-                    mStrTXD = "L1" + mStrTXDatano + "$Q" + P + "$S" + mStrTXSUM + "$%"
+                    mStrTXD = "L1" + mStrTXDatano + "$Q" + txtToolID.Text + "$S" + mStrTXSUM + "$%"
                     ' With the port closed the frame is still built and kept in mStrTXD, and this
                     ' method does not advance the digit.
                     If SerialPort1.IsOpen = True Then
@@ -307,52 +305,52 @@ Partial Public Class frmSetting
                 End If
 
             Case 5, -10
-                Dim TempOpt As Long
-                TempOpt = 0
+                Dim lngOption As Long
+                lngOption = 0
                 ' Bits of the option word are: 0 AUX, 1 tool lock, 2 brake, 3 PC connect, 4 and 5
                 ' test mode, 6 and 7 soft start, 8 rundown, 9 batch count. Combo text that matches
                 ' no entry adds nothing, the same as the first entry. Example: Torque judge/Angle
                 ' judge, 0.3sec, brake and batch count give 32 + 64 + 4 + 512 = 612, sent as 0264.
                 If cboTestsel.Text = "Torque judge/Angle monitor" Then
-                    TempOpt = TempOpt + 0
+                    lngOption = lngOption + 0
                 ElseIf cboTestsel.Text = "Torque monitor/Angle judge" Then
-                    TempOpt = TempOpt + 16
+                    lngOption = lngOption + 16
                 ElseIf cboTestsel.Text = "Torque judge/Angle judge" Then
-                    TempOpt = TempOpt + 32
+                    lngOption = lngOption + 32
                 ElseIf cboTestsel.Text = "Torque monitor/Angle monitor" Then
-                    TempOpt = TempOpt + 48
+                    lngOption = lngOption + 48
                 End If
                 If cboSftstart.Text = "0.2sec" Then
-                    TempOpt = TempOpt + 0
+                    lngOption = lngOption + 0
                 ElseIf cboSftstart.Text = "0.3sec" Then
-                    TempOpt = TempOpt + 64
+                    lngOption = lngOption + 64
                 ElseIf cboSftstart.Text = "0.4sec" Then
-                    TempOpt = TempOpt + 128
+                    lngOption = lngOption + 128
                 End If
                 If chkAUX.Checked = True Then
-                    TempOpt = TempOpt + 1
+                    lngOption = lngOption + 1
                 End If
                 If chkToollock.Checked = True Then
-                    TempOpt = TempOpt + 2
+                    lngOption = lngOption + 2
                 End If
                 If chkBrake.Checked = True Then
-                    TempOpt = TempOpt + 4
+                    lngOption = lngOption + 4
                 End If
                 If chkPCconnect.Checked = True Then
-                    TempOpt = TempOpt + 8
+                    lngOption = lngOption + 8
                 End If
                 If chkRundown.Checked = True Then
-                    TempOpt = TempOpt + 256
+                    lngOption = lngOption + 256
                 End If
                 If chkBatchCount.Checked = True Then
-                    TempOpt = TempOpt + 512
+                    lngOption = lngOption + 512
                 End If
-                If TempOpt <> Val("&H" + mStrOption) Then
+                If lngOption <> Val("&H" + mStrOption) Then
 
 
                     ' mStrNewOption is not local. Case 11 compares it with mStrOption and stores it,
                     ' so this step must run before Case 11.
-                    mStrNewOption = Hex(TempOpt)
+                    mStrNewOption = Hex(lngOption)
                     x = Len(mStrNewOption)
                     If x = 0 Then
                         mStrNewOption = "0000"
@@ -367,7 +365,7 @@ Partial Public Class frmSetting
                     End If
 
                     Dim TempLng3 As Double
-                    TempLng3 = TempOpt
+                    TempLng3 = lngOption
                     Datano = Val("&H" + mStrTXDatano)
                     Datano = Datano + mLngDatanoF * 16
                     TempLng3 = -(TempLng3 + Datano)
@@ -386,7 +384,7 @@ Partial Public Class frmSetting
                     If SerialPort1.IsOpen = True Then
                         CommOutput()
                     End If
-                ElseIf TempOpt = Val("&H" + mStrOption) Then
+                ElseIf lngOption = Val("&H" + mStrOption) Then
                     ' Set even when nothing changed, so that Case 11 sees no option change and
                     ' keeps the current word.
                     mStrNewOption = mStrOption
