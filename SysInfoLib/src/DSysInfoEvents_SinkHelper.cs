@@ -78,11 +78,11 @@ namespace SysInfoLib
             }
         }
 
-        public void SettingChanged(short a)
+        public void SettingChanged(short item)
         {
             if (this.m_SettingChangedDelegate != null)
             {
-                this.m_SettingChangedDelegate(a);
+                this.m_SettingChangedDelegate(item);
             }
         }
 
@@ -90,13 +90,13 @@ namespace SysInfoLib
         /// The bool is passed by ref so the handler can change it; with no handler it goes back to
         /// the caller exactly as it came in.
         /// </summary>
-        public void QueryChangeConfig(ref bool a)
+        public void QueryChangeConfig(ref bool cancel)
         {
             if (this.m_QueryChangeConfigDelegate != null)
             {
                 // If the delegate holds several handlers, each sees the value the one before it
                 // left, and the last write is what goes back.
-                this.m_QueryChangeConfigDelegate(ref a);
+                this.m_QueryChangeConfigDelegate(ref cancel);
             }
         }
 
@@ -128,11 +128,11 @@ namespace SysInfoLib
         /// Same ref rule as QueryChangeConfig: an unset handler leaves the caller's value
         /// unchanged.
         /// </summary>
-        public void PowerQuerySuspend(ref bool a)
+        public void PowerQuerySuspend(ref bool cancel)
         {
             if (this.m_PowerQuerySuspendDelegate != null)
             {
-                this.m_PowerQuerySuspendDelegate(ref a);
+                this.m_PowerQuerySuspendDelegate(ref cancel);
             }
         }
 
@@ -156,38 +156,38 @@ namespace SysInfoLib
         /// The four arguments go to the handler in the order received, with no checks; a null
         /// string is passed on as it is.
         /// </summary>
-        public void DeviceRemovePending(int a, int b, string c, int d)
+        public void DeviceRemovePending(int deviceType, int deviceID, string deviceName, int deviceData)
         {
             if (this.m_DeviceRemovePendingDelegate != null)
             {
-                this.m_DeviceRemovePendingDelegate(a, b, c, d);
+                this.m_DeviceRemovePendingDelegate(deviceType, deviceID, deviceName, deviceData);
             }
         }
 
-        public void DeviceRemoveComplete(int a, int b, string c, int d)
+        public void DeviceRemoveComplete(int deviceType, int deviceID, string deviceName, int deviceData)
         {
             if (this.m_DeviceRemoveCompleteDelegate != null)
             {
-                this.m_DeviceRemoveCompleteDelegate(a, b, c, d);
+                this.m_DeviceRemoveCompleteDelegate(deviceType, deviceID, deviceName, deviceData);
             }
         }
 
-        public void DeviceQueryRemoveFailed(int a, int b, string c, int d)
+        public void DeviceQueryRemoveFailed(int deviceType, int deviceID, string deviceName, int deviceData)
         {
             if (this.m_DeviceQueryRemoveFailedDelegate != null)
             {
-                this.m_DeviceQueryRemoveFailedDelegate(a, b, c, d);
+                this.m_DeviceQueryRemoveFailedDelegate(deviceType, deviceID, deviceName, deviceData);
             }
         }
 
         /// <summary>
-        /// Only e is by ref; the handler's last write to it is what the caller sees.
+        /// Only cancel is by ref; the handler's last write to it is what the caller sees.
         /// </summary>
-        public void DeviceQueryRemove(int a, int b, string c, int d, ref bool e)
+        public void DeviceQueryRemove(int deviceType, int deviceID, string deviceName, int deviceData, ref bool cancel)
         {
             if (this.m_DeviceQueryRemoveDelegate != null)
             {
-                this.m_DeviceQueryRemoveDelegate(a, b, c, d, ref e);
+                this.m_DeviceQueryRemoveDelegate(deviceType, deviceID, deviceName, deviceData, ref cancel);
             }
         }
 
@@ -195,30 +195,30 @@ namespace SysInfoLib
         /// DeviceOtherEvent takes three arguments, not four like the other device events, with the
         /// string second.
         /// </summary>
-        public void DeviceOtherEvent(int a, string b, int c)
+        public void DeviceOtherEvent(int deviceType, string eventName, int dataPointer)
         {
             if (this.m_DeviceOtherEventDelegate != null)
             {
-                this.m_DeviceOtherEventDelegate(a, b, c);
+                this.m_DeviceOtherEventDelegate(deviceType, eventName, dataPointer);
             }
         }
 
-        public void DeviceArrival(int a, int b, string c, int d)
+        public void DeviceArrival(int deviceType, int deviceID, string deviceName, int deviceData)
         {
             if (this.m_DeviceArrivalDelegate != null)
             {
-                this.m_DeviceArrivalDelegate(a, b, c, d);
+                this.m_DeviceArrivalDelegate(deviceType, deviceID, deviceName, deviceData);
             }
         }
 
         /// <summary>
         /// Both ints are handed to the handler unchanged and in the same order.
         /// </summary>
-        public void ConfigChanged(int a, int b)
+        public void ConfigChanged(int oldConfigNum, int newConfigNum)
         {
             if (this.m_ConfigChangedDelegate != null)
             {
-                this.m_ConfigChangedDelegate(a, b);
+                this.m_ConfigChangedDelegate(oldConfigNum, newConfigNum);
             }
         }
 
