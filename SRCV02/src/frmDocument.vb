@@ -1,11 +1,11 @@
 Imports VB = Microsoft.VisualBasic
+''' <summary>
+''' The window of Adjustment Mode and Document Mode: it receives the tool's fastening data (mode 3),
+''' answers each frame with its echo and shows each new record. Document Mode also appends the
+''' record to pStrSavefile.
+''' </summary>
 Public Class frmDocument
 
-    ''' <summary>
-    ''' The window of Adjustment Mode and Document Mode: it receives the tool's fastening data (mode
-    ''' 3), answers each frame with its echo and shows each new record. Document Mode also appends
-    ''' the record to pStrSavefile.
-    ''' </summary>
     Private mStrRXD As String
     Private mStrTXD As String
     Private mStrTXSUM As String
@@ -137,48 +137,48 @@ Public Class frmDocument
         End Try
     End Sub
 
-    Private Sub L_EchobackTxd(ByVal z As String)
+    Private Sub L_EchobackTxd(ByVal strDatano As String)
 
-        Dim mStrTXD1 As Long
-        Dim mStrTXSUM1 As Double
-        Dim mStrTXSUM2 As String
+        Dim lngLen As Long
+        Dim dblDatano As Double
+        Dim strSum As String
 
-        Static mStrTXD0 As String
-        Static mIn As Integer
+        Static strLastDatano As String
+        Static intRepeats As Integer
 
         ' Checksum is the negated address with only the low byte kept: "12" gives -18, hex ending
         ' "EE", so 12h + EEh sums to zero modulo 256.
-        mStrTXSUM1 = Val("&H" & z)
-        mStrTXSUM2 = 0 - mStrTXSUM1
-        mStrTXSUM = Hex(mStrTXSUM2)
+        dblDatano = Val("&H" & strDatano)
+        strSum = 0 - dblDatano
+        mStrTXSUM = Hex(strSum)
 
-        mStrTXD1 = Len(mStrTXSUM)
-        If mStrTXD1 >= 2 Then
+        lngLen = Len(mStrTXSUM)
+        If lngLen >= 2 Then
             mStrTXSUM = Strings.Right(mStrTXSUM, 2)
-        ElseIf mStrTXD1 < 2 Then
+        ElseIf lngLen < 2 Then
             ' An address of zero gives the one-digit checksum "0", not "00".
-            mStrTXSUM = Strings.Right(mStrTXSUM, CInt(mStrTXD1))
+            mStrTXSUM = Strings.Right(mStrTXSUM, lngLen)
         End If
 
-        mStrTXD = "L" & z & "$S" & mStrTXSUM & "$%"
+        mStrTXD = "L" & strDatano & "$S" & mStrTXSUM & "$%"
 
         If SerialPort1.IsOpen = False Then Exit Sub  'if not open the com port, then do nothing.
 
         Call CommOutput()
-        If mStrTXD0 = z Then
+        If strLastDatano = strDatano Then
             ' A repeated address prints dots, and after about 50 repeats it starts a new line with
             ' the received data.
-            If mIn < 50 Then
+            If intRepeats < 50 Then
                 txtStatus.AppendText("..")
             Else
                 txtStatus.AppendText(vbCrLf + mStrScrewFasteningDataReceiving)
-                mIn = 0
+                intRepeats = 0
             End If
-            mIn = mIn + 1
-        ElseIf mStrTXD0 <> z Then
+            intRepeats = intRepeats + 1
+        ElseIf strLastDatano <> strDatano Then
             txtStatus.AppendText(vbCrLf + mStrScrewFasteningDataReceiving)
-            mStrTXD0 = z
-            mIn = 0
+            strLastDatano = strDatano
+            intRepeats = 0
         End If
 
     End Sub
