@@ -30,7 +30,7 @@ Partial Public Class frmSetting
 		Dim mStrF068 As String
 		Dim mStrF069 As String
 		
-		Dim mIntValueTemp As Double
+		Dim dblDatano As Double
 		
 		
 		Dim mValueF007 As Double
@@ -44,10 +44,10 @@ Partial Public Class frmSetting
 		Dim mValueF069 As Double
 		
 		
-		mIntValueTemp = Val("&H" & mStrTXDatano)
-		mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
+		dblDatano = Val("&H" & mStrTXDatano)
+		dblDatano = dblDatano + (mLngDatanoF * 16)
 		
-		If mIntValueTemp - mIntDatanosta = 0 Then
+		If dblDatano - mIntDatanosta = 0 Then
 			
 			If Val(txtTfactor.Text) <> mDblTfactor Then
 				
@@ -81,12 +81,12 @@ Partial Public Class frmSetting
 				
 				
 				dblSum = mValueF007
-				mIntValueTemp = Val("&H" & mStrTXDatano)
-				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
+				dblDatano = Val("&H" & mStrTXDatano)
+				dblDatano = dblDatano + (mLngDatanoF * 16)
 				' The checksum byte is the two's complement of the data value plus the sequence
 				' number, so their sum is 0 modulo 256. For example, value 100 and sequence 3 give
 				' -103, whose low byte is 99 hex (153), and 100 + 3 + 153 = 256.
-				dblSum = -1 * (dblSum + mIntValueTemp)
+				dblSum = -1 * (dblSum + dblDatano)
 				
 				strSum = Hex(dblSum)
 				mIntTEMP2 = Len(strSum)
@@ -113,22 +113,22 @@ Partial Public Class frmSetting
 				' 15 wrapping to 1, and the routine re-enters itself for the next step. Steps 0 to
 				' 8 can each be skipped at most once before step 9, which always sends, so the
 				' recursion stays shallow.
-				mIntValueTemp = mIntValueTemp - (mLngDatanoF * 16)
-				If mIntValueTemp < 15 Then
-					mIntValueTemp = mIntValueTemp + 1
-				ElseIf mIntValueTemp >= 15 Then 
-					mIntValueTemp = 1
+				dblDatano = dblDatano - (mLngDatanoF * 16)
+				If dblDatano < 15 Then
+					dblDatano = dblDatano + 1
+				ElseIf dblDatano >= 15 Then 
+					dblDatano = 1
 				End If
 				
 				' mStrTXDatano keeps only the low digit; mLngDatanoF * 16 is added back whenever
 				' the sequence number is rebuilt.
-				mStrTXDatano = Hex(mIntValueTemp)
+				mStrTXDatano = Hex(dblDatano)
 				
 				Call L_CHANGEfactor()
 				
 			End If
 		
-		    ElseIf mIntValueTemp - mIntDatanosta = 1 Or mIntValueTemp - mIntDatanosta = -14 Then 
+		    ElseIf dblDatano - mIntDatanosta = 1 Or dblDatano - mIntDatanosta = -14 Then 
 			
 			' CDbl throws on empty or non-numeric text, unlike Val, so cboGear must hold a number
 			' whenever this step runs.
@@ -159,9 +159,9 @@ Partial Public Class frmSetting
 				
 				
 				dblSum = mValueF024
-				mIntValueTemp = Val("&H" & mStrTXDatano)
-				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				dblSum = -1 * (dblSum + mIntValueTemp)
+				dblDatano = Val("&H" & mStrTXDatano)
+				dblDatano = dblDatano + (mLngDatanoF * 16)
+				dblSum = -1 * (dblSum + dblDatano)
 				
 				strSum = Hex(dblSum)
 				mIntTEMP2 = Len(strSum)
@@ -180,20 +180,20 @@ Partial Public Class frmSetting
 			
 			ElseIf CDbl(cboGear.Text) = mDblGear Then 
 				
-				mIntValueTemp = mIntValueTemp - (mLngDatanoF * 16)
-				If mIntValueTemp < 15 Then
-					mIntValueTemp = mIntValueTemp + 1
-				ElseIf mIntValueTemp >= 15 Then 
-					mIntValueTemp = 1
+				dblDatano = dblDatano - (mLngDatanoF * 16)
+				If dblDatano < 15 Then
+					dblDatano = dblDatano + 1
+				ElseIf dblDatano >= 15 Then 
+					dblDatano = 1
 				End If
 				
-				mStrTXDatano = Hex(mIntValueTemp)
+				mStrTXDatano = Hex(dblDatano)
 				
 				Call L_CHANGEfactor()
 				
 			End If
 		
-		    ElseIf mIntValueTemp - mIntDatanosta = 2 Or mIntValueTemp - mIntDatanosta = -13 Then 
+		    ElseIf dblDatano - mIntDatanosta = 2 Or dblDatano - mIntDatanosta = -13 Then 
 			
 			' Text that is not a number counts as 0, which is sent as the least factor, 1.5.
 			If Not IsNumeric(txtRfactor.Text) Then txtRfactor.Text = "0"
@@ -239,9 +239,9 @@ Partial Public Class frmSetting
 				End If
 				
 				dblSum = mValueF002
-				mIntValueTemp = Val("&H" & mStrTXDatano)
-				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				dblSum = -1 * (dblSum + mIntValueTemp)
+				dblDatano = Val("&H" & mStrTXDatano)
+				dblDatano = dblDatano + (mLngDatanoF * 16)
+				dblSum = -1 * (dblSum + dblDatano)
 				
 				strSum = Hex(dblSum)
 				mIntTEMP2 = Len(strSum)
@@ -260,20 +260,20 @@ Partial Public Class frmSetting
 			
 			ElseIf CDbl(txtRfactor.Text) = mDblRfactor Then 
 				
-				mIntValueTemp = mIntValueTemp - (mLngDatanoF * 16)
-				If mIntValueTemp < 15 Then
-					mIntValueTemp = mIntValueTemp + 1
-				ElseIf mIntValueTemp >= 15 Then 
-					mIntValueTemp = 1
+				dblDatano = dblDatano - (mLngDatanoF * 16)
+				If dblDatano < 15 Then
+					dblDatano = dblDatano + 1
+				ElseIf dblDatano >= 15 Then 
+					dblDatano = 1
 				End If
 				
-				mStrTXDatano = Hex(mIntValueTemp)
+				mStrTXDatano = Hex(dblDatano)
 				
 				Call L_CHANGEfactor()
 				
 			End If
 		
-		    ElseIf mIntValueTemp - mIntDatanosta = 3 Or mIntValueTemp - mIntDatanosta = -12 Then 
+		    ElseIf dblDatano - mIntDatanosta = 3 Or dblDatano - mIntDatanosta = -12 Then 
 			
 			If Val(txtIfactor.Text) <> mDblIfactor Then
 				
@@ -302,9 +302,9 @@ Partial Public Class frmSetting
 				End If
 				
 				dblSum = mValueF003
-				mIntValueTemp = Val("&H" & mStrTXDatano)
-				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				dblSum = -1 * (dblSum + mIntValueTemp)
+				dblDatano = Val("&H" & mStrTXDatano)
+				dblDatano = dblDatano + (mLngDatanoF * 16)
+				dblSum = -1 * (dblSum + dblDatano)
 				
 				strSum = Hex(dblSum)
 				mIntTEMP2 = Len(strSum)
@@ -323,20 +323,20 @@ Partial Public Class frmSetting
 			
 			ElseIf Val(txtIfactor.Text) = mDblIfactor Then 
 				
-				mIntValueTemp = mIntValueTemp - (mLngDatanoF * 16)
-				If mIntValueTemp < 15 Then
-					mIntValueTemp = mIntValueTemp + 1
-				ElseIf mIntValueTemp >= 15 Then 
-					mIntValueTemp = 1
+				dblDatano = dblDatano - (mLngDatanoF * 16)
+				If dblDatano < 15 Then
+					dblDatano = dblDatano + 1
+				ElseIf dblDatano >= 15 Then 
+					dblDatano = 1
 				End If
 				
-				mStrTXDatano = Hex(mIntValueTemp)
+				mStrTXDatano = Hex(dblDatano)
 				
 				Call L_CHANGEfactor()
 				
 			End If
 		
-		    ElseIf mIntValueTemp - mIntDatanosta = 4 Or mIntValueTemp - mIntDatanosta = -11 Then 
+		    ElseIf dblDatano - mIntDatanosta = 4 Or dblDatano - mIntDatanosta = -11 Then 
 			
 			' The clamp is 0 to 255, so a non-numeric or zero entry is sent as 00.
 			If Val(txtGfactor.Text) <> mDblGfactor Then
@@ -365,9 +365,9 @@ Partial Public Class frmSetting
 				End If
 				
 				dblSum = mValueF004
-				mIntValueTemp = Val("&H" & mStrTXDatano)
-				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				dblSum = -1 * (dblSum + mIntValueTemp)
+				dblDatano = Val("&H" & mStrTXDatano)
+				dblDatano = dblDatano + (mLngDatanoF * 16)
+				dblSum = -1 * (dblSum + dblDatano)
 				
 				strSum = Hex(dblSum)
 				mIntTEMP2 = Len(strSum)
@@ -386,20 +386,20 @@ Partial Public Class frmSetting
 			
 			ElseIf Val(txtGfactor.Text) = mDblGfactor Then 
 				
-				mIntValueTemp = mIntValueTemp - (mLngDatanoF * 16)
-				If mIntValueTemp < 15 Then
-					mIntValueTemp = mIntValueTemp + 1
-				ElseIf mIntValueTemp >= 15 Then 
-					mIntValueTemp = 1
+				dblDatano = dblDatano - (mLngDatanoF * 16)
+				If dblDatano < 15 Then
+					dblDatano = dblDatano + 1
+				ElseIf dblDatano >= 15 Then 
+					dblDatano = 1
 				End If
 				
-				mStrTXDatano = Hex(mIntValueTemp)
+				mStrTXDatano = Hex(dblDatano)
 				
 				Call L_CHANGEfactor()
 				
 			End If
 		
-		    ElseIf mIntValueTemp - mIntDatanosta = 5 Or mIntValueTemp - mIntDatanosta = -10 Then 
+		    ElseIf dblDatano - mIntDatanosta = 5 Or dblDatano - mIntDatanosta = -10 Then 
 			
 			If Val(txtAfactor.Text) <> mDblAfactor Then
 				
@@ -428,9 +428,9 @@ Partial Public Class frmSetting
 				End If
 				
 				dblSum = mValueF005
-				mIntValueTemp = Val("&H" & mStrTXDatano)
-				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				dblSum = -1 * (dblSum + mIntValueTemp)
+				dblDatano = Val("&H" & mStrTXDatano)
+				dblDatano = dblDatano + (mLngDatanoF * 16)
+				dblSum = -1 * (dblSum + dblDatano)
 				
 				strSum = Hex(dblSum)
 				mIntTEMP2 = Len(strSum)
@@ -449,20 +449,20 @@ Partial Public Class frmSetting
 			
 			ElseIf Val(txtAfactor.Text) = mDblAfactor Then 
 				
-				mIntValueTemp = mIntValueTemp - (mLngDatanoF * 16)
-				If mIntValueTemp < 15 Then
-					mIntValueTemp = mIntValueTemp + 1
-				ElseIf mIntValueTemp >= 15 Then 
-					mIntValueTemp = 1
+				dblDatano = dblDatano - (mLngDatanoF * 16)
+				If dblDatano < 15 Then
+					dblDatano = dblDatano + 1
+				ElseIf dblDatano >= 15 Then 
+					dblDatano = 1
 				End If
 				
-				mStrTXDatano = Hex(mIntValueTemp)
+				mStrTXDatano = Hex(dblDatano)
 				
 				Call L_CHANGEfactor()
 				
 			End If
 		
-		    ElseIf mIntValueTemp - mIntDatanosta = 6 Or mIntValueTemp - mIntDatanosta = -9 Then 
+		    ElseIf dblDatano - mIntDatanosta = 6 Or dblDatano - mIntDatanosta = -9 Then 
 			
 			If Val(txtCfactor.Text) <> mDblCfactor Then
 				
@@ -505,9 +505,9 @@ Partial Public Class frmSetting
 				End If
 				
 				dblSum = mValueF006
-				mIntValueTemp = Val("&H" & mStrTXDatano)
-				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				dblSum = -1 * (dblSum + mIntValueTemp)
+				dblDatano = Val("&H" & mStrTXDatano)
+				dblDatano = dblDatano + (mLngDatanoF * 16)
+				dblSum = -1 * (dblSum + dblDatano)
 				
 				strSum = Hex(dblSum)
 				mIntTEMP2 = Len(strSum)
@@ -526,20 +526,20 @@ Partial Public Class frmSetting
 			
 			ElseIf Val(txtCfactor.Text) = mDblCfactor Then 
 				
-				mIntValueTemp = mIntValueTemp - (mLngDatanoF * 16)
-				If mIntValueTemp < 15 Then
-					mIntValueTemp = mIntValueTemp + 1
-				ElseIf mIntValueTemp >= 15 Then 
-					mIntValueTemp = 1
+				dblDatano = dblDatano - (mLngDatanoF * 16)
+				If dblDatano < 15 Then
+					dblDatano = dblDatano + 1
+				ElseIf dblDatano >= 15 Then 
+					dblDatano = 1
 				End If
 				
-				mStrTXDatano = Hex(mIntValueTemp)
+				mStrTXDatano = Hex(dblDatano)
 				
 				Call L_CHANGEfactor()
 				
 			End If
 		
-		    ElseIf mIntValueTemp - mIntDatanosta = 7 Or mIntValueTemp - mIntDatanosta = -8 Then 
+		    ElseIf dblDatano - mIntDatanosta = 7 Or dblDatano - mIntDatanosta = -8 Then 
 			
 			If Val(txtJfactor.Text) <> mDblJfactor Then
 				
@@ -564,9 +564,9 @@ Partial Public Class frmSetting
 				End If
 				
 				dblSum = mValueF069
-				mIntValueTemp = Val("&H" & mStrTXDatano)
-				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				dblSum = -1 * (dblSum + mIntValueTemp)
+				dblDatano = Val("&H" & mStrTXDatano)
+				dblDatano = dblDatano + (mLngDatanoF * 16)
+				dblSum = -1 * (dblSum + dblDatano)
 				
 				strSum = Hex(dblSum)
 				mIntTEMP2 = Len(strSum)
@@ -585,20 +585,20 @@ Partial Public Class frmSetting
 			
 			ElseIf Val(txtJfactor.Text) = mDblJfactor Then 
 				
-				mIntValueTemp = mIntValueTemp - (mLngDatanoF * 16)
-				If mIntValueTemp < 15 Then
-					mIntValueTemp = mIntValueTemp + 1
-				ElseIf mIntValueTemp >= 15 Then 
-					mIntValueTemp = 1
+				dblDatano = dblDatano - (mLngDatanoF * 16)
+				If dblDatano < 15 Then
+					dblDatano = dblDatano + 1
+				ElseIf dblDatano >= 15 Then 
+					dblDatano = 1
 				End If
 				
-				mStrTXDatano = Hex(mIntValueTemp)
+				mStrTXDatano = Hex(dblDatano)
 				
 				Call L_CHANGEfactor()
 				
 			End If
 		
-		    ElseIf mIntValueTemp - mIntDatanosta = 8 Or mIntValueTemp - mIntDatanosta = -7 Then 
+		    ElseIf dblDatano - mIntDatanosta = 8 Or dblDatano - mIntDatanosta = -7 Then 
 			
 			If Val(txtDfactor.Text) <> mDblDfactor Then
 				
@@ -626,9 +626,9 @@ Partial Public Class frmSetting
 				End If
 				
 				dblSum = mValueF068
-				mIntValueTemp = Val("&H" & mStrTXDatano)
-				mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
-				dblSum = -1 * (dblSum + mIntValueTemp)
+				dblDatano = Val("&H" & mStrTXDatano)
+				dblDatano = dblDatano + (mLngDatanoF * 16)
+				dblSum = -1 * (dblSum + dblDatano)
 				
 				strSum = Hex(dblSum)
 				mIntTEMP2 = Len(strSum)
@@ -647,28 +647,28 @@ Partial Public Class frmSetting
 			
 			ElseIf Val(txtDfactor.Text) = mDblDfactor Then 
 				
-				mIntValueTemp = mIntValueTemp - (mLngDatanoF * 16)
-				If mIntValueTemp < 15 Then
-					mIntValueTemp = mIntValueTemp + 1
-				ElseIf mIntValueTemp >= 15 Then 
-					mIntValueTemp = 1
+				dblDatano = dblDatano - (mLngDatanoF * 16)
+				If dblDatano < 15 Then
+					dblDatano = dblDatano + 1
+				ElseIf dblDatano >= 15 Then 
+					dblDatano = 1
 				End If
 				
-				mStrTXDatano = Hex(mIntValueTemp)
+				mStrTXDatano = Hex(dblDatano)
 				
 				Call L_CHANGEfactor()
 				
 			End If
 		
-		    ElseIf mIntValueTemp - mIntDatanosta = 9 Or mIntValueTemp - mIntDatanosta = -6 Then 
+		    ElseIf dblDatano - mIntDatanosta = 9 Or dblDatano - mIntDatanosta = -6 Then 
 			
-			mIntValueTemp = Val("&H" & mStrTXDatano)
-			mIntValueTemp = mIntValueTemp + (mLngDatanoF * 16)
+			dblDatano = Val("&H" & mStrTXDatano)
+			dblDatano = dblDatano + (mLngDatanoF * 16)
 			
 			' This step carries no data field; a fixed 64 takes the data value's place in the
 			' checksum.
 			dblSum = 64
-			dblSum = -1 * (dblSum + mIntValueTemp)
+			dblSum = -1 * (dblSum + dblDatano)
 			
 			strSum = Hex(dblSum)
 			mIntTEMP2 = Len(strSum)
@@ -686,7 +686,7 @@ Partial Public Class frmSetting
 			
 			Call CommOutput()
 			
-		    ElseIf mIntValueTemp - mIntDatanosta = 10 Or mIntValueTemp - mIntDatanosta = -5 Then 
+		    ElseIf dblDatano - mIntDatanosta = 10 Or dblDatano - mIntDatanosta = -5 Then 
 			
 			' Offset 10 sends nothing. Each form value that differs from its stored copy is copied
 			' into that copy and reported in the status log.
