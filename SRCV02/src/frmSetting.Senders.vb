@@ -25,13 +25,13 @@ Partial Public Class frmSetting
     ''' for the store step. The checksum makes lngValue plus the data number 0 modulo 256.
     ''' </summary>
     Private Sub L_SendTXD(ByVal strField As String, ByVal lngValue As Long)
-        Dim Datano As Long
-        Dim Strsx As String
-        Datano = Val("&H" + mStrTXDatano)
-        Datano = Datano + mLngDatanoF * 16
-        Strsx = Hex(-(lngValue + Datano))
-        If Len(Strsx) >= 2 Then Strsx = VB.Right(Strsx, 2)
-        mStrTXSUM = Strsx
+        Dim lngDatano As Long
+        Dim strSum As String
+        lngDatano = Val("&H" + mStrTXDatano)
+        lngDatano = lngDatano + mLngDatanoF * 16
+        strSum = Hex(-(lngValue + lngDatano))
+        If Len(strSum) >= 2 Then strSum = VB.Right(strSum, 2)
+        mStrTXSUM = strSum
         mLngTXTime = 0
         mStrTXD = "L" + Hex(mLngDatanoF) + mStrTXDatano + "$" + strField + "S" + mStrTXSUM + "$%"
         If SerialPort1.IsOpen = True Then
@@ -128,10 +128,10 @@ Partial Public Class frmSetting
     ''' step "@", then the values are kept and mode 8 sends the transmitter setting.
     ''' </summary>
     Private Sub L_CHANGERETXD()
-        Dim Datano As Long
-        Datano = Val("&H" + mStrTXDatano)
-        Datano = Datano + mLngDatanoF * 16
-        Select Case Datano - mIntDatanosta
+        Dim lngDatano As Long
+        lngDatano = Val("&H" + mStrTXDatano)
+        lngDatano = lngDatano + mLngDatanoF * 16
+        Select Case lngDatano - mIntDatanosta
             Case 0
                 L_SendField("V", L_ReOption(), 2)
             Case 1, -14
@@ -155,13 +155,13 @@ Partial Public Class frmSetting
     ''' option is kept and what butRetxd_Click locked is given back.
     ''' </summary>
     Private Sub L_CHANGEBTMTXD()
-        Dim Datano As Long
+        Dim lngDatano As Long
         Dim lngOption As Long
-        Datano = Val("&H" + mStrTXDatano)
-        Datano = Datano + mLngDatanoF * 16
+        lngDatano = Val("&H" + mStrTXDatano)
+        lngDatano = lngDatano + mLngDatanoF * 16
         lngOption = Val("&H" & VB.Left(S_BTOption & "0", 1)) * 16
         If chkPLCBatch.Checked = True Then lngOption = lngOption + 1
-        Select Case Datano - mIntDatanosta
+        Select Case lngDatano - mIntDatanosta
             Case 0
                 L_SendField("Z", lngOption, 2)
             Case 1, -14
