@@ -107,8 +107,8 @@ Public Class frmOpening
 
     Private Sub MenuSetting_Click(sender As System.Object, e As System.EventArgs) Handles MenuSetting.Click
         'Menu for setting
-        Dim objFrmPass As New frmPass
-        Dim objFrmSetting As New frmSetting
+        Dim objFrmPass As frmPass
+        Dim objFrmSetting As frmSetting
         Me.Cursor = Cursors.WaitCursor
         Dim PasswordError As String
         If pLanguageID = 1 Then
@@ -148,7 +148,6 @@ goHide:
 
         Dim bolTF As Boolean
         Dim objFrmDocument As frmDocument
-        Dim objFrmSetting As New frmSetting
 
         Dim ModeType As String
         Dim ErrorNO As String
@@ -216,7 +215,6 @@ goHide:
         Dim STR_TITLE As String
         Dim bolTF As Boolean
         Dim objFrmPass As frmPass
-        Dim objFrmSetting As frmSetting
         Dim objFrmDocument As frmDocument
 
         Dim ModeType As String
@@ -346,8 +344,6 @@ goHide:
         Me.Cursor = Cursors.Default
 
 
-        objFrmPass = New frmPass
-        objFrmSetting = New frmSetting
         objFrmPass = New frmPass
 
         ' Same password rule as the settings menu: the localized error text in lblNote means a

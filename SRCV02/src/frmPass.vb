@@ -107,8 +107,8 @@ Public Class frmPass
             e.Handled = True
         ElseIf e.KeyChar >= Chr(48) And e.KeyChar <= Chr(57) Then
             Try
-                Dim TempTextBox As Long
-                TempTextBox = CLng(txtPassword.Text + e.KeyChar)
+                Dim lngPassword As Long
+                lngPassword = CLng(txtPassword.Text + e.KeyChar)
             Catch ex As Exception
                 e.Handled = True
             End Try
