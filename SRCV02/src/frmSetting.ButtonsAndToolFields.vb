@@ -127,9 +127,8 @@ Partial Public Class frmSetting
         Cursor = Cursors.WaitCursor
         If Not SerialPort1.IsOpen Then L_OpenPort()
         mMsg = locStrMsg
-        ' 308 is 4 (Yes/No) + 48 (exclamation) + 256 (second button default), so No is
-        ' preselected.
-        mButton = 308
+        ' The second button is the default, so No is preselected.
+        mButton = vbYesNo + vbExclamation + vbDefaultButton2
         mTitle = mStrTitleE
         mResponse = MsgBox(mMsg, mButton, mTitle)
         If mResponse = MsgBoxResult.No Then

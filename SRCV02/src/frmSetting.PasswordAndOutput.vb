@@ -216,7 +216,7 @@ Partial Public Class frmSetting
                     mMsg = mStrErrNumber & Err.Number & vbCr & mStrCOMport & pStrTransport & vbCr & mStrIllegalCOMport
                     mTitle = mStrTitle & "No.310"
                     mButton = vbCritical + vbYesNo
-                    mResponse = MsgBox(mMsg, CInt(mButton), mTitle)
+                    mResponse = MsgBox(mMsg, mButton, mTitle)
                 Loop While mResponse <> vbYes
                 Try
                     If SerialPort1.IsOpen Then SerialPort1.Close()

@@ -197,20 +197,18 @@ Partial Public Class frmSetting
         '                          LOAD DATA FROM RS232C
         '---------------------------------------------------------------------
         Do
-3090:
             Try
                 ' Read only what has come: under Mono, ReadExisting on an empty line waits for data.
                 If SerialPort1.BytesToRead > 0 Then strInput = SerialPort1.ReadExisting
             Catch ex As Exception
                 Do
-309:                mErrTF = True
+                    mErrTF = True
                     mMsg = mStrErrNumber & Err.Number & vbCr & mStrCOMport & SetPort.pStrTransport & vbCr & mStrIllegalCOMport
                     mTitle = mStrTitle & "No.309"
-                    mButton = 20
-                    ' 20 is critical icon plus Yes/No buttons, and 6 is Yes. The prompt repeats
-                    ' until the user answers Yes.
+                    mButton = vbCritical + vbYesNo
+                    ' The prompt repeats until the user answers Yes.
                     mResponse = MsgBox(mMsg, mButton, mTitle)
-                Loop While mResponse <> 6
+                Loop While mResponse <> vbYes
                 Try
                     If SerialPort1.IsOpen = True Then
                         SerialPort1.Close()

@@ -15,7 +15,7 @@ Partial Public Class frmSetting
             mMsg = mStrErrCOMPort & vbCr & mStrErrNumber & Err.Number & vbCr & mStrCOMport & pStrTransport & vbCr & mStrIllegalCOMport
             mButton = vbCritical
             mTitle = mStrTitle & "No.311"
-            mResponse = MsgBox(mMsg, CInt(mButton), mTitle)
+            mResponse = MsgBox(mMsg, mButton, mTitle)
         End Try
     End Sub
 
