@@ -103,7 +103,7 @@ Public Class frmPass
         If e.KeyChar = Chr(Keys.Return) Then
             Me.Cursor = Cursors.WaitCursor
             Me.Button1.PerformClick()
-        ElseIf (e.KeyChar < Chr(48) Or e.KeyChar > Chr(57) Or e.KeyChar = Chr(46)) And e.KeyChar <> Chr(8) Then
+        ElseIf (e.KeyChar < Chr(48) Or e.KeyChar > Chr(57) Or e.KeyChar = Chr(46)) And e.KeyChar <> vbBack Then
             e.Handled = True
         ElseIf e.KeyChar >= Chr(48) And e.KeyChar <= Chr(57) Then
             Try

@@ -7,7 +7,7 @@ Partial Public Class frmSetting
         ' Format follows the current culture, so the second character of 1.1 formatted as "0.0" is
         ' the decimal separator: "1,1" or "1.1". Only the matching separator key is let through.
         If Mid(Format(1.1, "0.0"), 2, 1) = "," Then
-            If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> ","c And e.KeyChar <> Chr(8) Then
+            If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> ","c And e.KeyChar <> vbBack Then
                 ' Only allow numbers, comma and backspace
                 e.Handled = True
             ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = ","c Then
@@ -22,7 +22,7 @@ Partial Public Class frmSetting
                 End Try
             End If
         ElseIf Mid(Format(1.1, "0.0"), 2, 1) = "." Then
-            If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> Chr(8) Then
+            If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> vbBack Then
                 ' Only allow numbers, decimal and backspace
                 e.Handled = True
             ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = "."c Then
@@ -63,7 +63,7 @@ Partial Public Class frmSetting
     Private Sub txtRunstart_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtRunstart.KeyPress
         Dim lngRunstart As Long
         ' The decimal point is refused here, so run start can only be typed as a whole number.
-        If (e.KeyChar < "0"c Or e.KeyChar > "9"c Or e.KeyChar = "."c) And e.KeyChar <> Chr(8) Then
+        If (e.KeyChar < "0"c Or e.KeyChar > "9"c Or e.KeyChar = "."c) And e.KeyChar <> vbBack Then
             ' Only allow numbers, decimal and backspace
             e.Handled = True
         ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Then
@@ -95,7 +95,7 @@ Partial Public Class frmSetting
 
     Private Sub txtBatchSize_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtBatchSize.KeyPress
         Dim lngBatchSize As Long
-        If (e.KeyChar < "0"c Or e.KeyChar > "9"c Or e.KeyChar = "."c) And e.KeyChar <> Chr(8) Then
+        If (e.KeyChar < "0"c Or e.KeyChar > "9"c Or e.KeyChar = "."c) And e.KeyChar <> vbBack Then
             ' Only allow numbers, decimal and backspace
             e.Handled = True
         ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Then
@@ -112,7 +112,7 @@ Partial Public Class frmSetting
 
     Private Sub txtTfactor_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtTfactor.KeyPress
         Dim lngTfactor As Long
-        If (e.KeyChar < "0"c Or e.KeyChar > "9"c Or e.KeyChar = "."c) And e.KeyChar <> Chr(8) Then
+        If (e.KeyChar < "0"c Or e.KeyChar > "9"c Or e.KeyChar = "."c) And e.KeyChar <> vbBack Then
             ' Only allow numbers, decimal and backspace
             e.Handled = True
         ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Then
@@ -127,7 +127,7 @@ Partial Public Class frmSetting
 
     Private Sub txtIfactor_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtIfactor.KeyPress
         Dim lngIfactor As Long
-        If (e.KeyChar < "0"c Or e.KeyChar > "9"c Or e.KeyChar = "."c) And e.KeyChar <> Chr(8) Then
+        If (e.KeyChar < "0"c Or e.KeyChar > "9"c Or e.KeyChar = "."c) And e.KeyChar <> vbBack Then
             ' Only allow numbers, decimal and backspace
             e.Handled = True
         ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Then
@@ -153,7 +153,7 @@ Partial Public Class frmSetting
 
     Private Sub txtReBatchsize_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtReBatchsize.KeyPress
         Dim lngReBatchsize As Long
-        If (e.KeyChar < "0"c Or e.KeyChar > "9"c Or e.KeyChar = "."c) And e.KeyChar <> Chr(8) Then
+        If (e.KeyChar < "0"c Or e.KeyChar > "9"c Or e.KeyChar = "."c) And e.KeyChar <> vbBack Then
             ' Only allow numbers, decimal and backspace
             e.Handled = True
         ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Then
@@ -359,7 +359,7 @@ Partial Public Class frmSetting
     Private Sub txtPCBatch_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim dblPCBatch As Double
         If chkPCbatch.Checked = False Then Exit Sub
-        If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> Chr(8) Then
+        If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> vbBack Then
             ' Only allow numbers, decimal and backspace
             e.Handled = True
         ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = "."c Then
@@ -432,7 +432,7 @@ Partial Public Class frmSetting
         ' Same culture check as in the run max box, so the accepted separator matches what CDbl
         ' expects.
         If Mid(Format(1.1, "0.0"), 2, 1) = "," Then
-            If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> ","c And e.KeyChar <> Chr(8) Then
+            If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> ","c And e.KeyChar <> vbBack Then
                 ' Only allow numbers, comma and backspace
                 e.Handled = True
             ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = ","c Then
@@ -444,7 +444,7 @@ Partial Public Class frmSetting
                 End Try
             End If
         ElseIf Mid(Format(1.1, "0.0"), 2, 1) = "." Then
-            If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> Chr(8) Then
+            If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> vbBack Then
                 ' Only allow numbers, decimal and backspace
                 e.Handled = True
             ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = "."c Then
@@ -477,7 +477,7 @@ Partial Public Class frmSetting
         Dim dblGfactor As Double
         ' Only the dot is accepted as a separator here, whatever the culture. This is unlike the R
         ' factor box, which follows the culture.
-        If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> Chr(8) Then
+        If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> vbBack Then
             ' Only allow numbers, decimal and backspace
             e.Handled = True
 
@@ -504,7 +504,7 @@ Partial Public Class frmSetting
 
     Private Sub txtCfactor_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtCfactor.KeyPress
         Dim dblCfactor As Double
-        If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> Chr(8) Then
+        If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> vbBack Then
             ' Only allow numbers, decimal and backspace
             e.Handled = True
 
@@ -531,7 +531,7 @@ Partial Public Class frmSetting
 
     Private Sub txtAfactor_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtAfactor.KeyPress
         Dim dblAfactor As Double
-        If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> Chr(8) Then
+        If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> vbBack Then
             e.Handled = True
         ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = "."c Then
             Try
@@ -556,7 +556,7 @@ Partial Public Class frmSetting
 
     Private Sub txtJfactor_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtJfactor.KeyPress
         Dim dblJfactor As Double
-        If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> Chr(8) Then
+        If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> vbBack Then
             e.Handled = True
         ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = "."c Then
             Try
@@ -581,7 +581,7 @@ Partial Public Class frmSetting
 
     Private Sub txtDfactor_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDfactor.KeyPress
         Dim dblDfactor As Double
-        If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> Chr(8) Then
+        If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And e.KeyChar <> "."c And e.KeyChar <> vbBack Then
             e.Handled = True
         ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Or e.KeyChar = "."c Then
             Try

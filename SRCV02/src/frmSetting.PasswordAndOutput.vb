@@ -89,7 +89,7 @@ Partial Public Class frmSetting
     Private Sub txtNewPassword_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNewPassword.KeyPress
         ' Only digits and backspace get through. A digit is also refused when the text with that
         ' digit added no longer converts to Long, so entry stops at 9223372036854775807.
-        If (e.KeyChar < "0"c Or e.KeyChar > "9"c Or e.KeyChar = "."c) And Not (e.KeyChar = Chr(8)) Then
+        If (e.KeyChar < "0"c Or e.KeyChar > "9"c Or e.KeyChar = "."c) And Not (e.KeyChar = vbBack) Then
             e.Handled = True
         ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Then
             Try
@@ -157,7 +157,7 @@ Partial Public Class frmSetting
     End Sub
 
     Private Sub txtPCBatch_KeyPress1(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPCBatch.KeyPress
-        If (e.KeyChar < "0"c Or e.KeyChar > "9"c Or e.KeyChar = "."c) And Not (e.KeyChar = Chr(8)) Then
+        If (e.KeyChar < "0"c Or e.KeyChar > "9"c Or e.KeyChar = "."c) And Not (e.KeyChar = vbBack) Then
             e.Handled = True
         ElseIf e.KeyChar >= "0"c And e.KeyChar <= "9"c Then
             Try
