@@ -88,9 +88,8 @@ Partial Public Class frmSetting
         mLngTXMAXTime = mLngTXMAXTime + 1
         ' Modes, by their status messages: 0 loads the tool ID and settings, 1 and 2 send tool
         ' settings and factors, 4 loads and 5 sends the receiver setting, 6 searches Bluetooth, 7
-        ' loads and 8 sends the transmitter setting. Limits are in ticks: 50 is about 5 s per the
-        ' original comment. Any other mode leaves lngTotal at 0, so the timeout branch runs on the
-        ' first tick.
+        ' loads and 8 sends the transmitter setting. Limits are in ticks of 100 ms: 50 is 5 s. Any
+        ' other mode leaves lngTotal at 0, so the timeout branch runs on the first tick.
         If mLngDatanoF = 0 Or mLngDatanoF = 4 Or mLngDatanoF = 5 Or mLngDatanoF = 7 Or mLngDatanoF = 8 Then
             lngTotal = 50   'ID setting, re-setting,MBM LOad,MBM SetTXD time OVer=5sec
         ElseIf mLngDatanoF = 1 Or mLngDatanoF = 2 Then
